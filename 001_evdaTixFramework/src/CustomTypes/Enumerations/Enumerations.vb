@@ -56,6 +56,8 @@ Namespace CustomTypes.Enumerations
         InComplete
         Complete
         Exception
+        Success
+        ItemSelect
     End Enum
 #End Region
 
