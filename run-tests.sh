@@ -3,6 +3,7 @@
 # One test project per line; its DLL is bin/Debug/net48/<project file name>.dll.
 TEST_PROJECTS=(
   001_evdaTixFramework/tests/evdaTixFramework.Tests.vbproj
+  003_GrooveWebServicesV12Helpers/tests/GrooveWebServicesV12Helpers.Tests.csproj
 )
 cd "$(dirname "$0")"
 export MONO_IOMAP=all

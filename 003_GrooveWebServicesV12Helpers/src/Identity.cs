@@ -513,7 +513,6 @@ namespace GrooveWebServicesV12Helpers
 				// Close the file stream
 				if(fileStream != null)
 				{
-					fileStream.Flush();
 					fileStream.Close();
 				}
 			}

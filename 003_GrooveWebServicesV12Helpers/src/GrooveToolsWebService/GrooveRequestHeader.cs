@@ -1,0 +1,14 @@
+namespace GrooveWebServicesV12Helpers.GrooveToolsWebService
+{
+	// Shared by the sync proxy (GrooveTools, H3) and the async one (Tools).
+	[System.CodeDom.Compiler.GeneratedCode("System.Xml", "2.0.50727.1433")]
+	[System.Serializable]
+	[System.Xml.Serialization.XmlType(Namespace = "http://webservices.groove.net/Groove/2.0/Tools/")]
+	[System.Xml.Serialization.XmlRoot(Namespace = "http://webservices.groove.net/Groove/2.0/Tools/", IsNullable = false)]
+	public class GrooveRequestHeader : System.Web.Services.Protocols.SoapHeader
+	{
+		public string GrooveRequestKey { get; set; }
+
+		public string GrooveIdentityURL { get; set; }
+	}
+}

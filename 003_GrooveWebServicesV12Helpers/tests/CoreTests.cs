@@ -1,0 +1,205 @@
+using System;
+using System.IO;
+using System.Linq;
+using System.Net;
+using System.Web.Services.Protocols;
+using GrooveWebServicesV12Helpers;
+using Microsoft.Win32;
+using Xunit;
+
+namespace GrooveWebServicesV12Helpers.Tests
+{
+	/// <summary>Jobs 13, 14, 15, 17 and 20: accounts, workspaces, messages, Local, binding.</summary>
+	[Collection("Host")]
+	public class CoreTests
+	{
+		const string FileSharing = "urn:groove.net:Groove.Core.Tools.System.TelespaceTypes.FileSharing";
+		readonly HostFixture m_Fixture;
+
+		public CoreTests(HostFixture i_Fixture)
+		{
+			m_Fixture = i_Fixture;
+		}
+
+		static string[] Names(Space[] i_Spaces)
+		{
+			return i_Spaces.Select(s => s.Name).ToArray();
+		}
+
+		[Fact]
+		public void AccountsIdentitiesAndSpaces()
+		{
+			Account[] accounts = Account.GetAccounts(new Context());
+			Assert.Equal(new[] { "Alice Archer", "Bob Baker" }, accounts.Select(a => a.Name));
+			Account alice = accounts[0];
+			Assert.Equal(new[] { "Alice Archer", "Alice Archer (Work)" }, alice.Identities.Select(i => i.Name));
+			Assert.Equal(alice.Identities[0].URI, alice.IdentityURL);
+			Assert.StartsWith("/GWS/Groove/2.0/Accounts/", alice.URI);
+
+			Identity identity = alice.Identities[0];
+			Assert.Same(alice, identity.Account);
+			Space[] spaces = identity.StandardSpaces;
+			Assert.Contains("Project Apollo", Names(spaces));
+			Assert.DoesNotContain("Shared Documents", Names(spaces));
+			Assert.Contains("Shared Documents", Names(identity.GetSpaces(FileSharing)));
+			Assert.DoesNotContain("Project Apollo", Names(identity.GetSpaces(FileSharing)));
+			Assert.Contains("Recruiting", Names(alice.Identities[1].StandardSpaces));
+			Assert.DoesNotContain("Project Apollo", Names(alice.Identities[1].StandardSpaces));
+
+			Space apollo = identity.OpenSpace(spaces.First(s => s.Name == "Project Apollo").URI);
+			Assert.Equal("Project Apollo", apollo.Name);
+			Assert.Equal("Planning of the Apollo launch", apollo.Description);
+			Assert.Same(identity, apollo.Identity);
+			Assert.True(Guid.TryParse(apollo.ID, out Guid id));
+		}
+
+		[Fact]
+		public void WorkspaceManagement()
+		{
+			Identity identity = m_Fixture.Bob.Identities[0];
+			string plain = identity.CreateSpace("Job14 plain");
+			string described = identity.CreateSpace("Job14 described", "With a description");
+			string typed = identity.CreateSpace("Job14 typed", "Typed", "urn:groove.net:Groove.Core.Tools.System.TelespaceTypes.Generic");
+			Assert.StartsWith("/GWS/Groove/2.0/Spaces/grooveTelespace/", plain);
+			Assert.Equal("With a description", identity.OpenSpace(described).Description);
+
+			string gsaPath = Path.GetTempFileName();
+			File.WriteAllBytes(gsaPath, new byte[] { 1, 2, 3 });
+			string fromPath = identity.CreateSpaceFromGSA(gsaPath, "Job14 archive path", "secret");
+			string fromBytes = identity.CreateSpaceFromGSA(new byte[] { 1, 2, 3, 4 }, "Job14 archive bytes", "secret");
+			Assert.Equal("Created from an archive of 4 bytes", identity.OpenSpace(fromBytes).Description);
+			Assert.Throws<SoapException>(() => identity.CreateSpaceFromGSA(gsaPath + ".missing", "Job14 none", "x"));
+
+			string sharing = identity.CreateGrooveFileSharingSpace(Path.GetTempPath(), "Job14 sharing");
+			string[] standard = Names(identity.StandardSpaces);
+			Assert.Contains("Job14 plain", standard);
+			Assert.Contains("Job14 typed", standard);
+			Assert.Contains("Job14 archive path", standard);
+			Assert.DoesNotContain("Job14 sharing", standard);
+			Assert.Contains(sharing, identity.GetSpaces(FileSharing).Select(s => s.URI));
+
+			string invitation = identity.SerializeInvitationForSpace(plain, "Participant");
+			Assert.Contains("Role=\"Participant\"", invitation);
+			Assert.Contains(plain, invitation);
+			string invitationPath = gsaPath + ".gwi";
+			identity.CreateInvitationFileForSpace(invitationPath, described, "Manager");
+			Assert.Contains("Job14 described", File.ReadAllText(invitationPath));
+			File.Delete(invitationPath);
+			File.Delete(gsaPath);
+
+			foreach (string uri in new[] { plain, described, typed, fromPath, fromBytes, sharing })
+				identity.DeleteSpace(uri, true, true);
+			Assert.DoesNotContain(Names(identity.StandardSpaces), n => n.StartsWith("Job14"));
+			Assert.Throws<SoapException>(() => identity.OpenSpace(plain));
+		}
+
+		[Fact]
+		public void SendReplyAndForwardMessages()
+		{
+			Identity alice = m_Fixture.Alice.Identities[0];
+			Identity bob = m_Fixture.Bob.Identities[0];
+			alice.SendMessage(bob.URI, "Job15 plain");
+			string file = Path.GetTempFileName();
+			File.WriteAllText(file, "twelve bytes");
+			alice.SendMessage(bob.URI, "Job15 with file", file);
+
+			Message[] bobMessages = m_Fixture.Bob.Messages;
+			Message plain = bobMessages.Single(m => m.Content.Body == "Job15 plain");
+			Assert.Equal("Alice Archer", plain.Header.Sender);
+			Assert.Equal("New", plain.Header.Category);
+			Assert.Equal(new[] { "Bob Baker" }, plain.Header.Recipients.Select(r => r.Name));
+			Assert.Equal(bob.URI, plain.Header.Recipients[0].URI);
+			Assert.False(plain.Header.HasAttachments);
+			Message withFile = bobMessages.Single(m => m.Content.Body == "Job15 with file");
+			Assert.True(withFile.Header.HasAttachments);
+			MessageAttachment attachment = withFile.Content.Attachments.Single();
+			Assert.Equal(Path.GetFileName(file), attachment.DisplayName);
+			Assert.Equal(12, attachment.Size);
+			Assert.Equal(MessageAttachment.AttachmentType.File, attachment.Type);
+			Assert.Contains(m_Fixture.Alice.Messages, m => m.Content.Body == "Job15 plain" && m.Header.Category == "Sent");
+
+			bob.ReplyToMessage(plain.Header.URI, "Job15 reply");
+			Message reply = m_Fixture.Alice.Messages.Single(m => m.Content.Body.StartsWith("Job15 reply"));
+			Assert.Equal("Bob Baker", reply.Header.Sender);
+			Assert.Contains("Job15 plain", reply.Content.Body);
+
+			Identity aliceWork = m_Fixture.Alice.Identities[1];
+			bob.ForwardMessage(withFile.Header.URI, "Job15 forward", aliceWork.URI);
+			Message forward = m_Fixture.Alice.Messages.Single(m => m.Content.Body.StartsWith("Job15 forward"));
+			Assert.Equal("Alice Archer (Work)", forward.Header.Recipients.Single().Name);
+			Assert.Equal(Path.GetFileName(file), forward.Content.Attachments.Single().DisplayName);
+
+			Assert.Throws<SoapException>(() => alice.SendMessage(bob.URI, "Job15 missing", file + ".missing"));
+			File.Delete(file);
+		}
+
+		[Fact]
+		public void LocalViewAndLaunchFile()
+		{
+			Identity identity = m_Fixture.Alice.Identities[0];
+			string uri = identity.StandardSpaces[0].URI;
+			Local.View(identity, uri, true);
+			Local.LaunchFile(identity, uri + "/report.doc", "edit", true);
+			Local.CreateInitializedLocalWebService(identity.IdentityURL, uri, identity.Context).View(uri, true, true);
+			string[] log = m_Fixture.Host.Log;
+			Assert.Contains("View /GWS/Groove/2.0/Local/ " + uri + " True True", log);
+			Assert.Contains("LaunchFile /GWS/Groove/2.0/Local/ " + uri + "/report.doc edit True", log);
+			Assert.Contains("View " + uri + " " + uri + " True True", log);
+		}
+
+		[Fact]
+		public void BindableURLAndBindToObject()
+		{
+			Account alice = m_Fixture.Alice;
+			Identity identity = alice.Identities[0];
+			string identityID = identity.URI.Substring(identity.URI.LastIndexOf('/') + 1);
+			Assert.Equal(alice.BindableURL + "/Identity#" + identityID, identity.BindableURL);
+
+			Space apollo = identity.StandardSpaces.First(s => s.Name == "Project Apollo");
+			Assert.Equal(identity.BindableURL + "/Space#" + apollo.ID, apollo.BindableURL);
+			string[] parts = { "Space#" + apollo.ID };
+			Space bound = (Space)identity.BindToObject(ref parts, 0);
+			Assert.Equal("Project Apollo", bound.Name);
+
+			string[] unknown = { "Tool#" + apollo.ID };
+			Assert.Equal("Unknown identity url part - 'Tool'", Assert.Throws<Exception>(() => identity.BindToObject(ref unknown, 0)).Message);
+			string[] missing = { "Space#" + Guid.NewGuid() };
+			Assert.StartsWith("Unable to find Space", Assert.Throws<Exception>(() => identity.BindToObject(ref missing, 0)).Message);
+		}
+
+		[Fact]
+		public void HostNotRunning()
+		{
+			const string path = @"Software\Groove\WebServices";
+			try
+			{
+				using (RegistryKey key = Registry.CurrentUser.CreateSubKey(path))
+				{
+					key.DeleteValue("LocalHTTPPort");
+					key.DeleteValue("LocalRequestKey");
+				}
+				Assert.ThrowsAny<Exception>(() => new Context());
+
+				// Published, but nothing listens there (the port of a listener just closed).
+				var probe = new System.Net.Sockets.TcpListener(IPAddress.Loopback, 0);
+				probe.Start();
+				int port = ((IPEndPoint)probe.LocalEndpoint).Port;
+				probe.Stop();
+				using (RegistryKey key = Registry.CurrentUser.CreateSubKey(path))
+				{
+					key.SetValue("LocalHTTPPort", port.ToString());
+					key.SetValue("LocalRequestKey", "stale");
+				}
+				Assert.Throws<WebException>(() => Account.GetAccounts(new Context()));
+			}
+			finally
+			{
+				using (RegistryKey key = Registry.CurrentUser.CreateSubKey(path))
+				{
+					key.SetValue("LocalHTTPPort", m_Fixture.Host.Port.ToString());
+					key.SetValue("LocalRequestKey", m_Fixture.Host.RequestKey);
+				}
+			}
+		}
+	}
+}
