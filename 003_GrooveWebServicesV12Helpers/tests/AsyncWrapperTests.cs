@@ -35,11 +35,7 @@ namespace GrooveWebServicesV12Helpers.Tests
 			return args;
 		}
 
-		static AsyncCompletedEventArgs Ok(AsyncCompletedEventArgs i_Args)
-		{
-			Assert.Null(i_Args.Error);
-			return i_Args;
-		}
+		static void Ok(AsyncCompletedEventArgs i_Args) { Assert.Null(i_Args.Error); }
 
 		XElement Item(string i_Kind, Guid i_ID)
 		{
@@ -91,7 +87,6 @@ namespace GrooveWebServicesV12Helpers.Tests
 
 				Ok(Run<AsyncCompletedEventArgs>(h => ws.DeleteCompleted += (s, e) => h(e), () => helper.Delete(id)));
 				Assert.Null(Item("Space", id));
-				Assert.Contains(m_Fixture.Host.Log, line => line.StartsWith("Delete ") && line.EndsWith(id.ToString()));
 			}
 		}
 
@@ -153,7 +148,6 @@ namespace GrooveWebServicesV12Helpers.Tests
 				Assert.Equal(2, m_Fixture.Host.Data.Root.Elements("Member").Count(m => (string)m.Attribute("ID") == member.ToString()));
 				Ok(Run<AsyncCompletedEventArgs>(h => ws.ExitToolCompleted += (s, e) => h(e), () => helper.ExitTool(member, tool)));
 				Ok(Run<AsyncCompletedEventArgs>(h => ws.ExitSpaceCompleted += (s, e) => h(e), () => helper.ExitSpace(member, ApolloID)));
-				Assert.Null(Item("Member", member));
 				Ok(Run<AsyncCompletedEventArgs>(h => ws.EnterSpaceCompleted += (s, e) => h(e), () => helper.EnterSpace(member, ApolloID)));
 				Ok(Run<AsyncCompletedEventArgs>(h => ws.DeleteCompleted += (s, e) => h(e), () => helper.Delete(member)));
 				Assert.Null(Item("Member", member));

@@ -35,6 +35,7 @@ namespace GrooveHost
 			return uri;
 		}
 
+		/// <summary>A reply (to the sender) or a forward (no recipient yet) from the message's first recipient, in its account.</summary>
 		XElement ReplyOf(XElement i_Message, string i_Subject, string i_Body, int i_AttachmentType, string[] i_Attachments, bool i_ToSender)
 		{
 			XElement message = new XElement("Message", new XAttribute("ID", Guid.NewGuid().ToString()), new XAttribute("Category", "Sent"), new XAttribute("Subject", i_Subject ?? ""),

@@ -1,5 +1,5 @@
-// Async SOAP proxy of the Subscriptions wrapper, hand-written in the style of wsdl.exe output. Its
-// namespace and SOAPActions (http://webservices.groove.net/Groove/2.0/SubscriptionsService/<Operation>) are its own, apart from the sync proxies'.
+// SOAP proxy with the asynchronous calls of the wrappers, hand-written in the style of wsdl.exe
+// output. Its namespace and SOAPAction prefix (.../SubscriptionsService/) are its own, apart from the sync proxies'.
 namespace GrooveWebServicesV12Helpers.GrooveSubscriptionsWebService
 {
 	using System.ComponentModel;

@@ -1,23 +1,11 @@
-// Async SOAP proxy of the VCard wrapper, hand-written in the style of wsdl.exe output. Its
-// namespace and SOAPActions (http://webservices.groove.net/Groove/2.0/VCardService/<Operation>) are its own, apart from the sync proxies'.
+// SOAP proxy of the vCard service for the GrooveVCardService wrapper, hand-written in the style of
+// wsdl.exe output. The wrapper only points it at the endpoint and disposes it: it calls no operation.
 namespace GrooveWebServicesV12Helpers.GrooveVCardWebService
 {
-	using System.ComponentModel;
-	using System.Threading;
-	using System.Web.Services;
-	using System.Web.Services.Description;
-	using System.Web.Services.Protocols;
-
 	[System.Diagnostics.DebuggerStepThrough]
-	[DesignerCategory("code")]
-	[WebServiceBinding(Name = "VCardBinding", Namespace = VCard.NS)]
-	public class VCard : SoapHttpClientProtocol
+	[System.ComponentModel.DesignerCategory("code")]
+	[System.Web.Services.WebServiceBinding(Name = "VCardBinding", Namespace = "http://webservices.groove.net/Groove/2.0/VCardService/")]
+	public class VCard : System.Web.Services.Protocols.SoapHttpClientProtocol
 	{
-		internal const string NS = "http://webservices.groove.net/Groove/2.0/VCardService/";
-
-		/// <summary>Only the endpoint; the wrapper calls no operation.</summary>
-		public VCard()
-		{
-		}
 	}
 }
