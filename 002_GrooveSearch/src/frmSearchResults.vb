@@ -158,7 +158,7 @@ Public Class frmSearchResults
                         Catch ex As Exception
 
                         End Try
-                    ElseIf strType = "Discussion" Or strType = "Forms" Or strType = "Issue Tracker" Then
+                    ElseIf strType = "Discussion" Or strType = "Forms" Or strType = "IssueTracker" Then
 
                         ' Any other Source type for these tool types does nothing.
                         If TypeOf iGrooveObject Is GrvForm Then

@@ -43,12 +43,11 @@ Namespace GrooveObjects
             End If
 
             'Callback
-            RaiseEvent FormEntry(New SingleSearchResult(objFormTool.Space.Name, FormName, FormType, Nothing, Nothing, objFormTool.URI, _objIdentity), Me)
+            RaiseEvent FormEntry(New SingleSearchResult(objFormTool.Space.Name, FormName, FormType, Nothing, Nothing, objFormTool.URI, _objIdentity), _objForm)
 
         End Function
         ''' <summary>
-        ''' Works like the Forms overload, but reports the tool name instead of the form name and
-        ''' passes the new child node as the owner.
+        ''' Works like the Forms overload, but reports the tool name instead of the form name.
         ''' </summary>
         Private Function AddNewForm(ByVal objFormTool As GrooveWebServicesV12Helpers.Forms2.FormsTool, ByVal FormName As String, ByRef dtTableStructure As DataTable, ByRef FormType As String) As enumWorkState
             Dim _objForm As New GrvForm(FormName, dtTableStructure, _objIdentity, FormType)
