@@ -4,6 +4,7 @@
 TEST_PROJECTS=(
   001_evdaTixFramework/tests/evdaTixFramework.Tests.vbproj
   003_GrooveWebServicesV12Helpers/tests/GrooveWebServicesV12Helpers.Tests.csproj
+  002_GrooveSearch/tests/GrooveSearch.Tests.vbproj
 )
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
