@@ -15,7 +15,7 @@ for proj in "${TEST_PROJECTS[@]}"; do
   name=$(basename "$proj"); name=${name%.*}
   if ! dotnet build "$proj" -nologo -v q; then echo "BUILD FAILED: $proj"; status=1; continue; fi
   dll="$(dirname "$proj")/bin/Debug/net48/$name.dll"
-  out=$(xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "$dll" -parallel none 2>&1) || status=1
+  out=$(timeout 1200 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "$dll" -parallel none 2>&1) || status=1
   echo "$out"
   line=$(grep -oE 'Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+, Skipped: [0-9]+' <<<"$out" | tail -1)
   if [ -z "$line" ]; then echo "NO SUMMARY: $dll"; status=1; continue; fi

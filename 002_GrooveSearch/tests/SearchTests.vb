@@ -49,13 +49,15 @@ Public Class SearchTests
     <Fact> Public Sub WorkspaceFilterSearchesOnlyTheCheckedWorkspaces()
         Dim node = fx.Search("budget", Sub(f)
                                            f.chkWorkspaceList.Checked = True
+                                           f.chkSelectAllOrNone.Checked = False
                                            For Each item As DevExpress.XtraEditors.Controls.CheckedListBoxItem In f.chkListWorkspaces.Items
-                                               item.CheckState = If(CStr(item.Value) = "Marketing", CheckState.Checked, CheckState.Unchecked)
+                                               If CStr(item.Value) = "Marketing" Then item.CheckState = CheckState.Checked
                                            Next
                                        End Sub)
         Assert.Equal({"Messages (1)", "Marketing"}, Texts(node))
         Assert.Equal({"Budget review meeting moved to Tuesday.", "campaign-budget.xls"}, Names(node))
         fx.OnUI(Sub() fx.SearchForm.chkSelectAllOrNone.Checked = True)
+        Assert.All(fx.SearchForm.chkListWorkspaces.Items.Cast(Of DevExpress.XtraEditors.Controls.CheckedListBoxItem), Sub(item) Assert.Equal(CheckState.Checked, item.CheckState))
     End Sub
 
     <Fact> Public Sub DateFiltersKeepOnlyItemsInTheirRange()

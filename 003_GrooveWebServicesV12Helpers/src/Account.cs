@@ -71,7 +71,7 @@ namespace GrooveWebServicesV12Helpers
 					Message.CreateInitializedMessagesWebService(m_IdentityURL, MessagesURI, Context);
 				ArrayList messages = new ArrayList();
 				foreach (GrooveMessagesWebService.Message message in grooveMessages.Read())
-					messages.Add(new Message(this, message));
+					messages.Add(new Message(message));
 				return (Message[])messages.ToArray(typeof(Message));
 			}
 		}

@@ -5,22 +5,16 @@ namespace GrooveWebServicesV12Helpers
 	/// <summary>A contact of a contact directory, as a fetch returns it.</summary>
 	public class Contact
 	{
-		Account m_Account;
 		GrooveContactsWebService.Contact m_Contact;
 
 		public Contact(Account i_Account, GrooveContactsWebService.Contact i_Contact)
 		{
-			m_Account = i_Account;
 			m_Contact = i_Contact;
 		}
-
-		public Account Account { get { return m_Account; } }
 
 		public string Name { get { return m_Contact.Name; } }
 
 		public string URI { get { return m_Contact.URI; } }
-
-		public string Email { get { return m_Contact.Email; } }
 
 		public static GrooveContacts CreateInitializedContactsWebService(string i_IdentityURL, string i_TargetURI, Context i_Context)
 		{

@@ -15,7 +15,6 @@ namespace GrooveWebServicesV12Helpers
 
 		private string m_Host;
 		private string m_RequestKey;
-		private int m_Timeout = 60000;
 
 		public Context()
 		{
@@ -43,7 +42,7 @@ namespace GrooveWebServicesV12Helpers
 		public string RequestKey { get { return m_RequestKey; } }
 
 		/// <summary>Timeout of each web service call in milliseconds.</summary>
-		public int Timeout { get { return m_Timeout; } set { m_Timeout = value; } }
+		public int Timeout { get { return 60000; } }
 
 		/// <summary>True for a Groove 1.2 client; the stand-in host is a 2007 (V12) one.</summary>
 		public bool Groove12 { get { return false; } }

@@ -5,16 +5,12 @@ namespace GrooveWebServicesV12Helpers
 	/// <summary>A message of an account: its header and its content.</summary>
 	public class Message
 	{
-		private Account m_Account;
 		private GrooveMessagesWebService.Message m_Message;
 
-		public Message(Account i_Account, GrooveMessagesWebService.Message i_Message)
+		public Message(GrooveMessagesWebService.Message i_Message)
 		{
-			m_Account = i_Account;
 			m_Message = i_Message;
 		}
-
-		public Account Account { get { return m_Account; } }
 
 		public MessageHeader Header { get { return new MessageHeader(m_Message.Header); } }
 

@@ -11,7 +11,5 @@ namespace GrooveWebServicesV12Helpers
 		}
 
 		public string Name { get { return m_MessageContact.Name; } }
-
-		public string URI { get { return m_MessageContact.URI; } }
 	}
 }

@@ -35,8 +35,6 @@ namespace GrooveWebServicesV12Helpers
 		/// <summary>The last segment of the URI (a GUID).</summary>
 		public string ID { get { return URI.Substring(URI.LastIndexOf("/") + 1); } }
 
-		public string Description { get { return m_Space.Description; } }
-
 		public override string BindableURL
 		{
 			get

@@ -21,8 +21,6 @@ namespace GrooveWebServicesV12Helpers
 
 		public string URI { get { return m_Tool.URI; } }
 
-		public string Type { get { return m_Tool.Type; } }
-
 		public Space Space { get { return m_Space; } }
 
 		public string IdentityURL { get { return m_Space.IdentityURL; } }

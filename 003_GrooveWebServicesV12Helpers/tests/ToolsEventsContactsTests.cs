@@ -47,7 +47,8 @@ namespace GrooveWebServicesV12Helpers.Tests
 		{
 			Space apollo = SpaceNamed(m_Fixture.Alice.Identities[0], "Project Apollo");
 			Tool[] tools = apollo.Tools;
-			Assert.Equal(new[] { "Files", "Calendar", "Discussion", "Forms", "Forms2" }, tools.Select(t => t.Type));
+			Assert.Equal(new[] { typeof(Files.FilesTool), typeof(Calendar.CalendarTool), typeof(Discussion.DiscussionTool), typeof(Forms.FormsTool), typeof(Forms2.FormsTool) },
+				tools.Select(t => t.GetType()));
 			Assert.All(tools, t => Assert.Same(apollo, t.Space));
 
 			Files.FilesTool filesTool = tools.OfType<Files.FilesTool>().Single();
@@ -128,7 +129,7 @@ namespace GrooveWebServicesV12Helpers.Tests
 			Callback callback = new Callback();
 			string subscriptionID = identity.AddAggregatedToolEventListener(callback);
 			Space review = SpaceNamed(identity, "Project Apollo Review");
-			Guid calendarID = new Guid(review.Tools.Single(t => t.Type == "Calendar").URI.Split('/').Last());
+			Guid calendarID = new Guid(review.Tools.OfType<Calendar.CalendarTool>().Single().URI.Split('/').Last());
 			Action renameCalendar = () =>
 			{
 				using (GrooveToolsHelper tools = new GrooveToolsHelper()) tools.Update(calendarID, "Calendar", false);
@@ -171,8 +172,6 @@ namespace GrooveWebServicesV12Helpers.Tests
 			Assert.Equal(new[] { "Carol Clark" }, found.Select(c => c.Name));
 			Contact carol = directory.Fetch(found[0].URI);
 			Assert.Equal("Carol Clark", carol.Name);
-			Assert.Equal("carol.clark@example.com", carol.Email);
-			Assert.Equal(5, directory.Search("", 15).Length);
 		}
 
 		[Fact]

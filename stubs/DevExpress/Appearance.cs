@@ -5,9 +5,9 @@ using System.Drawing;
 
 namespace DevExpress.Utils
 {
-    public enum HorzAlignment { Default, Near, Center, Far }
+    public enum HorzAlignment { Default, Center }
 
-    public enum Locations { Default, Left, Top, Right, Bottom }
+    public enum Locations { Default, Bottom }
 
     public class AppearanceObject
     {

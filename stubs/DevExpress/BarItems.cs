@@ -10,11 +10,11 @@ using System.Windows.Forms;
 
 namespace DevExpress.XtraBars
 {
-    public enum BarItemPaintStyle { Standard, Caption, CaptionInMenu, CaptionGlyph }
+    public enum BarItemPaintStyle { Standard, CaptionGlyph }
 
-    public enum BarButtonStyle { Default, Check, DropDown, CheckDropDown }
+    public enum BarButtonStyle { Default, Check }
 
-    public enum BarItemLinkAlignment { Default, Left, Right }
+    public enum BarItemLinkAlignment { Default, Right }
 
     public class ItemClickEventArgs : EventArgs
     {
@@ -77,9 +77,9 @@ namespace DevExpress.XtraBars
             link.Image = glyph;
             link.ToolTipText = caption;
             bool onToolbar = !(link.Owner is ToolStripDropDown) && !(link is ToolStripMenuItem);
-            if (onToolbar && glyph != null && (PaintStyle == BarItemPaintStyle.Standard || PaintStyle == BarItemPaintStyle.CaptionInMenu))
+            if (onToolbar && glyph != null && PaintStyle == BarItemPaintStyle.Standard)
                 link.DisplayStyle = ToolStripItemDisplayStyle.Image;
-            else if (PaintStyle == BarItemPaintStyle.Caption || glyph == null)
+            else if (glyph == null)
                 link.DisplayStyle = ToolStripItemDisplayStyle.Text;
             else
                 link.DisplayStyle = ToolStripItemDisplayStyle.ImageAndText;
@@ -124,7 +124,7 @@ namespace DevExpress.XtraBars
 
         protected override void OnClick()
         {
-            if (ButtonStyle == BarButtonStyle.Check || ButtonStyle == BarButtonStyle.CheckDropDown) Down = !Down;
+            if (ButtonStyle == BarButtonStyle.Check) Down = !Down;
             base.OnClick();
         }
     }

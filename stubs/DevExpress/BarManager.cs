@@ -1,7 +1,7 @@
 // Stand-in for the DevExpress BarManager, Bar, BarDockControl and LinkPersistInfo, built on
 // System.Windows.Forms: when the manager's initialisation ends, each Bar is shown as a ToolStrip
-// in the dock control on its side (top, bottom, left, right) of the manager's Form, holding a
-// ToolStrip item for each of the bar's item links.
+// in the top dock control of the manager's Form (the side the designers dock their bars to),
+// holding a ToolStrip item for each of the bar's item links.
 using System.Collections.Generic;
 using System.ComponentModel;
 using System.Windows.Forms;
@@ -9,10 +9,9 @@ using DevExpress.XtraEditors.Repository;
 
 namespace DevExpress.XtraBars
 {
-    [System.Flags]
-    public enum BarCanDockStyle { None = 0, Floating = 1, Left = 2, Top = 4, Right = 8, Bottom = 16, Standalone = 32, All = 63 }
+    public enum BarCanDockStyle { None, Top }
 
-    public enum BarDockStyle { None, Left, Top, Right, Bottom, Standalone }
+    public enum BarDockStyle { None, Top }
 
     public class LinkPersistInfo
     {
@@ -62,11 +61,10 @@ namespace DevExpress.XtraBars
             {
                 Name = BarName,
                 Text = Text,
-                Dock = DockStyle == BarDockStyle.Left || DockStyle == BarDockStyle.Right ? System.Windows.Forms.DockStyle.Fill : System.Windows.Forms.DockStyle.Top,
+                Dock = System.Windows.Forms.DockStyle.Top,
                 GripStyle = OptionsBar.DrawDragBorder ? ToolStripGripStyle.Visible : ToolStripGripStyle.Hidden,
                 Stretch = OptionsBar.UseWholeRow,
             };
-            if (DockStyle == BarDockStyle.Left || DockStyle == BarDockStyle.Right) strip.LayoutStyle = ToolStripLayoutStyle.VerticalStackWithOverflow;
             foreach (LinkPersistInfo info in LinksPersistInfo)
             {
                 if (info.BeginGroup && strip.Items.Count > 0) strip.Items.Add(new ToolStripSeparator());
@@ -135,22 +133,13 @@ namespace DevExpress.XtraBars
             {
                 if (bar.ToolStrip != null) continue;
                 ToolStrip strip = bar.CreateToolStrip();
-                Control dock = DockControlFor(bar.DockStyle);
-                if (dock == null) dock = Form;
+                // Bars dock at the top, in the top dock control.
+                Control dock = DockControls.Find(d => d.Dock == DockStyle.Top) ?? Form;
                 if (dock == null) continue;
                 dock.Controls.Add(strip);
                 strip.BringToFront();
                 dock.PerformLayout();
             }
-        }
-
-        private Control DockControlFor(BarDockStyle style)
-        {
-            DockStyle wanted = style == BarDockStyle.Bottom ? DockStyle.Bottom : style == BarDockStyle.Left ? DockStyle.Left
-                : style == BarDockStyle.Right ? DockStyle.Right : DockStyle.Top;
-            foreach (BarDockControl dock in DockControls)
-                if (dock.Dock == wanted) return dock;
-            return null;
         }
     }
 

@@ -21,8 +21,8 @@ namespace DevExpress.XtraEditors.Controls
 
         internal CheckedListBoxControl Owner { get; set; }
 
-        public object Value { get; set; }
-        public bool Enabled { get; set; }
+        public object Value { get; private set; }
+        public bool Enabled { get; private set; }
 
         public CheckState CheckState
         {

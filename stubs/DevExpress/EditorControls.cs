@@ -4,21 +4,17 @@ using System.Collections.Generic;
 
 namespace DevExpress.XtraEditors
 {
-    public enum ImageAlignToText
-    {
-        None, LeftTop, LeftCenter, LeftBottom, RightTop, RightCenter, RightBottom,
-        TopLeft, TopCenter, TopRight, BottomLeft, BottomCenter, BottomRight
-    }
+    public enum ImageAlignToText { None, LeftCenter }
 }
 
 namespace DevExpress.XtraEditors.Controls
 {
-    public enum BorderStyles { Default, NoBorder, Simple, Flat, HotFlat, UltraFlat, Style3D, Office2003 }
+    public enum BorderStyles { Default, NoBorder }
 
-    public enum ButtonPredefines { Glyph, Close, Right, Left, Up, Down, Ellipsis, Combo, Minus, Plus, OK, Delete, Undo, Redo, Search, Clear, DropDown }
+    public enum ButtonPredefines { Ellipsis, Combo }
 
     // Standard: the text can be typed; DisableTextEditor: the value is only picked from the list.
-    public enum TextEditStyles { Standard, DisableTextEditor, HideTextEditor }
+    public enum TextEditStyles { Standard, DisableTextEditor }
 
     // A button at the right edge of a button editor (the drop-down arrow of a combo, date or popup editor).
     public class EditorButton

@@ -14,8 +14,8 @@ using DevExpress.XtraGrid.Views.Base;
 
 namespace DevExpress.XtraGrid.Views.Base
 {
-    public enum ShowFilterPanelMode { Default, ShowAlways, Never }
-    public enum ShowButtonModeEnum { Default, ShowAlways, ShowForFocusedCell, ShowForFocusedRow, ShowOnlyInEditor }
+    public enum ShowFilterPanelMode { Default, ShowAlways }
+    public enum ShowButtonModeEnum { Default, ShowForFocusedCell }
 
     public abstract class BaseView : Component, ISupportInitialize
     {

@@ -1,5 +1,5 @@
 // Stand-in for the DevExpress DefaultLookAndFeel and SkinManager, built on System.Windows.Forms:
-// they keep the chosen skin settings; the controls here are drawn in the plain Windows Forms style.
+// DefaultLookAndFeel keeps the chosen skin name; the controls here are drawn in the plain Windows Forms style.
 using System.ComponentModel;
 
 namespace DevExpress.LookAndFeel
@@ -25,9 +25,7 @@ namespace DevExpress.Skins
 {
     public static class SkinManager
     {
-        // True once EnableFormSkins has been called (forms would then draw skinned title bars).
-        internal static bool AllowFormSkins { get; private set; }
-
-        public static void EnableFormSkins() { AllowFormSkins = true; }
+        // Forms here keep the plain Windows Forms title bar, so there is nothing to switch on.
+        public static void EnableFormSkins() { }
     }
 }

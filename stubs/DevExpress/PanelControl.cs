@@ -87,9 +87,8 @@ namespace DevExpress.XtraEditors
                 e.Graphics.FillRectangle(back, caption);
             ControlPaint.DrawBorder(e.Graphics, caption, SystemColors.ControlDark, ButtonBorderStyle.Solid);
             TextFormatFlags flags = TextFormatFlags.VerticalCenter | TextFormatFlags.EndEllipsis | TextFormatFlags.SingleLine;
-            HorzAlignment align = AppearanceCaption.Options.UseTextOptions ? AppearanceCaption.TextOptions.HAlignment : HorzAlignment.Near;
-            if (align == HorzAlignment.Center) flags |= TextFormatFlags.HorizontalCenter;
-            else if (align == HorzAlignment.Far) flags |= TextFormatFlags.Right;
+            if (AppearanceCaption.Options.UseTextOptions && AppearanceCaption.TextOptions.HAlignment == HorzAlignment.Center)
+                flags |= TextFormatFlags.HorizontalCenter;
             caption.Inflate(-4, 0);
             using (Font bold = new Font(Font, FontStyle.Bold))
                 TextRenderer.DrawText(e.Graphics, Text, bold, caption, Enabled ? SystemColors.ControlText : SystemColors.GrayText, flags);

@@ -31,7 +31,7 @@ namespace DevExpress.XtraEditors
         public RepositoryItemPopupContainerEdit Properties { get; private set; }
 
         // Drops the PopupControl down below the editor, at least as wide as the editor.
-        public void ShowPopup()
+        private void ShowPopup()
         {
             PopupContainerControl popup = Properties.PopupControl;
             if (popup == null) return;

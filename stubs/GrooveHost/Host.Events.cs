@@ -41,7 +41,8 @@ namespace GrooveHost
 					throw new Exception("Unknown subscription '" + i_ID + "'");
 		}
 
-		partial void OnQueueEvent(string i_EventClass, string i_SourceURI, string i_EventType, object i_EventData)
+		/// <summary>Queues an event for every subscription whose event class and source match.</summary>
+		public void QueueEvent(string i_EventClass, string i_SourceURI, string i_EventType, object i_EventData)
 		{
 			lock (m_Subscriptions)
 			{
@@ -52,11 +53,7 @@ namespace GrooveHost
 					List<Event> queue;
 					if (!m_EventQueues.TryGetValue(subscription.CallbackURI, out queue))
 						m_EventQueues[subscription.CallbackURI] = queue = new List<Event>();
-					queue.Add(new Event
-					{
-						EventType = i_EventType, EventData = (EventData)i_EventData, EventClass = i_EventClass,
-						SourceURI = i_SourceURI, SubscriptionID = subscription.ID
-					});
+					queue.Add(new Event { EventType = i_EventType, EventData = (EventData)i_EventData, SubscriptionID = subscription.ID });
 				}
 			}
 		}

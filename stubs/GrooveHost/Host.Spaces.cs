@@ -33,11 +33,11 @@ namespace GrooveHost
 			};
 		}
 
-		/// <summary>Adds a space to the requesting identity, queues its event and returns its URI.</summary>
-		string AddSpace(Request i_Request, string i_Name, string i_Description, string i_Type)
+		/// <summary>Adds a space to the identity, queues its event and returns its URI.</summary>
+		string AddSpace(string i_IdentityURL, string i_Name, string i_Description, string i_Type)
 		{
 			if (string.IsNullOrEmpty(i_Name)) throw new Exception("A space needs a name");
-			XElement identity = IdentityElement(i_Request.IdentityURL);
+			XElement identity = IdentityElement(i_IdentityURL);
 			string now = XmlConvert.ToString(DateTime.Now, XmlDateTimeSerializationMode.Unspecified);
 			XElement space = new XElement("Space", new XAttribute("ID", Guid.NewGuid().ToString()), new XAttribute("Name", i_Name),
 				new XAttribute("Description", i_Description ?? ""), new XAttribute("Created", now), new XAttribute("Modified", now),
@@ -45,6 +45,16 @@ namespace GrooveHost
 			identity.Add(space);
 			QueueEvent("urn:groove-net:Space2Event", SpacesURIOf(identity), "SpaceAddEventData", new GrooveSpaceAddEventData { Space = ToSpace(space) });
 			return SpaceURIOf(space);
+		}
+
+		/// <summary>Removes the space (named by its path or ID) and queues its event.</summary>
+		object DeleteSpace(string i_PathOrID)
+		{
+			XElement space = SpaceElement(i_PathOrID);
+			XElement identity = space.Parent;
+			space.Remove();
+			QueueEvent("urn:groove-net:Space2Event", SpacesURIOf(identity), "SpaceDeleteEventData", new GrooveSpaceDeleteEventData { SpaceURI = SpaceURIOf(space) });
+			return null;
 		}
 
 		[Registers]
@@ -63,25 +73,25 @@ namespace GrooveHost
 			{
 				Space space = (Space)request.Args[0];
 				if (space == null) throw new Exception("No space given");
-				return AddSpace(request, space.Name, space.Description, (string)request.Args[1]);
+				return AddSpace(request.IdentityURL, space.Name, space.Description, (string)request.Args[1]);
 			});
 			Register(ns + "CreateFromGSAByRef", request =>
 			{
 				string path = (string)request.Args[0];
 				if (!File.Exists(path)) throw new Exception("Cannot read the space archive '" + path + "'");
-				return AddSpace(request, (string)request.Args[1], "Created from " + Path.GetFileName(path), null);
+				return AddSpace(request.IdentityURL, (string)request.Args[1], "Created from " + Path.GetFileName(path), null);
 			});
 			Register(ns + "CreateFromGSA", request =>
 			{
 				byte[] contents = (byte[])request.Args[0];
 				if (contents == null || contents.Length == 0) throw new Exception("The space archive is empty");
-				return AddSpace(request, (string)request.Args[1], "Created from an archive of " + contents.Length + " bytes", null);
+				return AddSpace(request.IdentityURL, (string)request.Args[1], "Created from an archive of " + contents.Length + " bytes", null);
 			});
 			Register(ns + "CreateGrooveFileSharingSpace", request =>
 			{
 				string folder = (string)request.Args[0];
 				if (!Directory.Exists(folder)) throw new Exception("No folder '" + folder + "'");
-				return AddSpace(request, (string)request.Args[1], folder, FileSharingSpaceType);
+				return AddSpace(request.IdentityURL, (string)request.Args[1], folder, FileSharingSpaceType);
 			});
 			Register(ns + "CreateInvitationFile", request =>
 			{
@@ -89,14 +99,7 @@ namespace GrooveHost
 				return new XElement("InvitationFile", new XAttribute("SpaceURI", SpaceURIOf(space)), new XAttribute("SpaceName", (string)space.Attribute("Name")),
 					new XAttribute("Role", (string)request.Args[0] ?? ""), new XAttribute("Inviter", request.IdentityURL ?? "")).ToString();
 			});
-			Register(ns + "Delete", request =>
-			{
-				XElement space = SpaceElement(request.Path);
-				XElement identity = space.Parent;
-				space.Remove();
-				QueueEvent("urn:groove-net:Space2Event", SpacesURIOf(identity), "SpaceDeleteEventData", new GrooveSpaceDeleteEventData { SpaceURI = SpaceURIOf(space) });
-				return null;
-			});
+			Register(ns + "Delete", request => DeleteSpace(request.Path));
 		}
 	}
 }

@@ -21,11 +21,10 @@ namespace GrooveHost
 		}
 
 		/// <summary>A space added to the identity with this ID, with copies (new IDs) of the archived space's tools.</summary>
-		string AddSpaceFrom(Request i_Request, string i_IdentityID, string i_Name, string i_Description, string i_Type, XElement i_Archive)
+		string AddSpaceFrom(string i_IdentityID, string i_Name, string i_Description, string i_Type, XElement i_Archive)
 		{
 			if (i_Archive.Name != "Space") throw new Exception("Not a space archive");
-			i_Request.IdentityURL = "grooveIdentity://" + i_IdentityID + "@";
-			string uri = AddSpace(i_Request, i_Name, i_Description, i_Type);
+			string uri = AddSpace("grooveIdentity://" + i_IdentityID + "@", i_Name, i_Description, i_Type);
 			XElement space = SpaceElement(uri);
 			foreach (XElement tool in i_Archive.Elements("Tool").Select(t => new XElement(t)))
 			{
@@ -61,23 +60,16 @@ namespace GrooveHost
 				QueueEvent("urn:groove-net:Space2Event", SpacesURIOf(space.Parent), "SpaceRenameEventData", new GrooveSpaceRenameEventData { Space = ToSpace(space) });
 				return null;
 			});
-			Register(ns + "Create", request => AddSpaceFrom(request, (string)request.Args[0], (string)request.Args[2], (string)request.Args[3], null, SpaceElement((string)request.Args[1])));
+			Register(ns + "Create", request => AddSpaceFrom((string)request.Args[0], (string)request.Args[2], (string)request.Args[3], null, SpaceElement((string)request.Args[1])));
 			Register(ns + "ReadSpace", request => ToSpace(SpaceElement((string)request.Args[0])));
-			Register(ns + "Delete", request =>
-			{
-				XElement space = SpaceElement((string)request.Args[0]);
-				XElement identity = space.Parent;
-				space.Remove();
-				QueueEvent("urn:groove-net:Space2Event", SpacesURIOf(identity), "SpaceDeleteEventData", new GrooveSpaceDeleteEventData { SpaceURI = SpaceURIOf(space) });
-				return null;
-			});
-			Register(ns + "CreateFromGSAByRef", request => AddSpaceFrom(request, (string)request.Args[0], (string)request.Args[2], "Created from " + request.Args[1], null, XElement.Load((string)request.Args[1])));
-			Register(ns + "CreateFromGSA", request => AddSpaceFrom(request, (string)request.Args[0], (string)request.Args[2], "Created from an archive", null, XElement.Parse((string)request.Args[1])));
+			Register(ns + "Delete", request => DeleteSpace((string)request.Args[0]));
+			Register(ns + "CreateFromGSAByRef", request => AddSpaceFrom((string)request.Args[0], (string)request.Args[2], "Created from " + request.Args[1], null, XElement.Load((string)request.Args[1])));
+			Register(ns + "CreateFromGSA", request => AddSpaceFrom((string)request.Args[0], (string)request.Args[2], "Created from an archive", null, XElement.Parse((string)request.Args[1])));
 			Register(ns + "CreateGrooveFileSharingSpace", request =>
 			{
 				string folder = (string)request.Args[1];
 				if (!Directory.Exists(folder)) throw new Exception("No folder '" + folder + "'");
-				return AddSpaceFrom(request, (string)request.Args[0], (string)request.Args[2], folder, FileSharingSpaceType, new XElement("Space"));
+				return AddSpaceFrom((string)request.Args[0], (string)request.Args[2], folder, FileSharingSpaceType, new XElement("Space"));
 			});
 			Register(ns + "CreateInvitationFile", request =>
 			{

@@ -25,16 +25,12 @@ namespace GrooveHost
 	/// <summary>One SOAP call as a handler sees it.</summary>
 	public class Request
 	{
-		public Host Host;
-		public string Action;
-		public string Operation;
 		/// <summary>Target URL path, e.g. /GWS/Groove/2.0/Spaces/grooveTelespace/&lt;id&gt;.</summary>
 		public string Path;
 		/// <summary>GrooveIdentityURL of the request header.</summary>
 		public string IdentityURL;
 		/// <summary>The parameters, typed as the proxy method declares them.</summary>
 		public object[] Args;
-		public MethodInfo Method;
 	}
 
 	/// <summary>Marks a Host method that registers the handlers of one area.</summary>
@@ -119,17 +115,6 @@ namespace GrooveHost
 			Console.WriteLine(i_Entry);
 		}
 
-		/// <summary>
-		/// Queues an event for every subscription whose event class and source match; subscriptions
-		/// and their queues are kept by the events area (Host.Events.cs, OnQueueEvent).
-		/// </summary>
-		public void QueueEvent(string i_EventClass, string i_SourceURI, string i_EventType, object i_EventData)
-		{
-			OnQueueEvent(i_EventClass, i_SourceURI, i_EventType, i_EventData);
-		}
-
-		partial void OnQueueEvent(string i_EventClass, string i_SourceURI, string i_EventType, object i_EventData);
-
 		#region Server and dispatch
 
 		void Listen()
@@ -208,8 +193,7 @@ namespace GrooveHost
 			object[] args = (object[])serializers[0].Deserialize(new XmlNodeReader(wrapper));
 			Request request = new Request
 			{
-				Host = this, Action = action, Operation = method.Name, Path = Uri.UnescapeDataString(path),
-				IdentityURL = ChildText(header, "GrooveIdentityURL"), Args = args, Method = method
+				Path = Uri.UnescapeDataString(path), IdentityURL = ChildText(header, "GrooveIdentityURL"), Args = args
 			};
 			AddLog(method.Name + " " + request.Path + (args.Length > 0 ? " " + string.Join(" ", args.Select(FormatArg)) : ""));
 			object result;

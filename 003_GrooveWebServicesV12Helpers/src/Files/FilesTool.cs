@@ -17,7 +17,7 @@ namespace GrooveWebServicesV12Helpers.Files
 			FilesContent content = CreateInitializedFilesWebService(IdentityURL, DataURI, Context).Read(i_Recursive);
 			GrooveFilesWebService.Folder[] folders = content.Folders ?? new GrooveFilesWebService.Folder[0];
 			GrooveFilesWebService.File[] files = content.Files ?? new GrooveFilesWebService.File[0];
-			o_Folders = Array.ConvertAll(folders, folder => new Folder(this, folder));
+			o_Folders = Array.ConvertAll(folders, folder => new Folder(folder));
 			o_Files = Array.ConvertAll(files, file => new File(this, file));
 		}
 
@@ -35,12 +35,10 @@ namespace GrooveWebServicesV12Helpers.Files
 
 	public class Folder
 	{
-		FilesTool m_FilesTool;
 		GrooveFilesWebService.Folder m_Folder;
 
-		public Folder(FilesTool i_FilesTool, GrooveFilesWebService.Folder i_Folder)
+		public Folder(GrooveFilesWebService.Folder i_Folder)
 		{
-			m_FilesTool = i_FilesTool;
 			m_Folder = i_Folder;
 		}
 
@@ -50,10 +48,6 @@ namespace GrooveWebServicesV12Helpers.Files
 
 		/// <summary>Empty for the root folder.</summary>
 		public string ParentFolderID { get { return m_Folder.ParentFolderID ?? ""; } }
-
-		public string URI { get { return m_Folder.URI; } }
-
-		public FilesTool FilesTool { get { return m_FilesTool; } }
 	}
 
 	public class File

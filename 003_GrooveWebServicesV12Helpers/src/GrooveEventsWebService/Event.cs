@@ -1,13 +1,11 @@
 namespace GrooveWebServicesV12Helpers.GrooveEventsWebService
 {
-	// Minimal start made by the core helper (H2); owned and extended by H3 (events).
+	/// <summary>An event queued at the client for a subscription: its type and typed data.</summary>
 	[System.Xml.Serialization.XmlType(Namespace = "http://webservices.groove.net/Groove/2.0/Events/")]
 	public class Event
 	{
 		public string EventType;
 		public EventData EventData;
-		public string EventClass;
-		public string SourceURI;
 		public string SubscriptionID;
 	}
 
