@@ -2,10 +2,15 @@
 ''' One account of the collaboration client, as listed in the account combo and menu.
 ''' </summary>
 Public Class GrvAccount
-    Public ReadOnly Property AccountInfo As GrooveWebServicesV12Helpers.Account
+    Private _objAccountInfo As GrooveWebServicesV12Helpers.Account
+    Public ReadOnly Property AccountInfo() As GrooveWebServicesV12Helpers.Account
+        Get
+            Return _objAccountInfo
+        End Get
+    End Property
 
     Public Sub New(ByVal objAccount As GrooveWebServicesV12Helpers.Account)
-        AccountInfo = objAccount
+        _objAccountInfo = objAccount
     End Sub
 
     ''' <summary>

@@ -4,8 +4,7 @@ using GrooveWebServicesV12Helpers.GrooveSpacesWebService;
 namespace GrooveWebServicesV12Helpers
 {
 	/// <summary>
-	/// A workspace of an identity. Its tools live in Space.Tools.cs, which also binds the URL
-	/// parts below the space (BindToTool).
+	/// A workspace of an identity. Its tools live in Space.Tools.cs.
 	/// </summary>
 	public partial class Space : GrooveWebServicesV12HelpersBase
 	{
@@ -47,16 +46,7 @@ namespace GrooveWebServicesV12Helpers
 
 		public override object BindToObject(ref string[] i_URLParts, int i_URLPartIndex)
 		{
-			object nextLevelObject = null;
-			BindToTool(i_URLParts[i_URLPartIndex], ref nextLevelObject);
-			if (nextLevelObject == null)
-				throw new Exception("Unknown space url part - '" + i_URLParts[i_URLPartIndex] + "'");
-			if (i_URLParts.Length > ++i_URLPartIndex)
-				nextLevelObject = ((IBindServices)nextLevelObject).BindToObject(ref i_URLParts, i_URLPartIndex);
-			return nextLevelObject;
+			throw new Exception("Unknown space url part - '" + i_URLParts[i_URLPartIndex] + "'");
 		}
-
-		/// <summary>Sets o_Object to the tool that the part names ("Tool#&lt;id&gt;"), if any.</summary>
-		partial void BindToTool(string i_URLPart, ref object o_Object);
 	}
 }

@@ -47,7 +47,7 @@ namespace GrooveHost
 				string[] uris = (string[])request.Args[2] ?? new string[0];
 				Contact[] contacts = ContactDirectoryElement((string)request.Args[3]).Elements("Contact")
 					.Where(contact => uris.Contains((string)contact.Attribute("URI")))
-					.Select(contact => new Contact { Name = (string)contact.Attribute("Name"), URI = (string)contact.Attribute("URI"), Email = (string)contact.Attribute("Email") }).ToArray();
+					.Select(contact => new Contact { Name = (string)contact.Attribute("Name"), URI = (string)contact.Attribute("URI") }).ToArray();
 				return AnswerLater(request, "ContactFetchResultsEventData", new GrooveContactFetchResultsEventData { ContactList = contacts });
 			});
 		}

@@ -40,8 +40,7 @@ namespace GrooveHost
 					ID = (string)i_Message.Attribute("ID"), URI = uri, Category = category,
 					Sender = i_Message.Elements("Sender").Select(contact).FirstOrDefault(),
 					Recipients = i_Message.Elements("Recipient").Select(contact).ToArray(),
-					HasAttachments = i_Message.Elements("Attachment").Any(),
-					Created = (DateTime?)i_Message.Attribute("Created") ?? DateTime.MinValue
+					HasAttachments = i_Message.Elements("Attachment").Any()
 				},
 				Content = new MessageContent
 				{
@@ -82,7 +81,6 @@ namespace GrooveHost
 			{
 				string id = Guid.NewGuid().ToString();
 				return new XElement("Message", new XAttribute("ID", id), new XAttribute("Category", category),
-					new XAttribute("Created", XmlConvert.ToString(DateTime.Now, XmlDateTimeSerializationMode.Unspecified)),
 					new XElement("Sender", new XAttribute("Name", (string)sender.Attribute("Name")), new XAttribute("URI", i_SenderURI)),
 					recipients.Select(uri => new XElement("Recipient", new XAttribute("Name", NameOf(uri)), new XAttribute("URI", uri))),
 					new XElement("Body", i_Body ?? ""),

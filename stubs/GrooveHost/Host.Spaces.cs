@@ -26,9 +26,6 @@ namespace GrooveHost
 				URI = SpaceURIOf(i_Space),
 				Name = (string)i_Space.Attribute("Name"),
 				Description = (string)i_Space.Attribute("Description"),
-				Created = (DateTime?)i_Space.Attribute("Created") ?? DateTime.MinValue,
-				Modified = (DateTime?)i_Space.Attribute("Modified") ?? DateTime.MinValue,
-				Type = (string)i_Space.Attribute("Type"),
 				ToolsURI = "/GWS/Groove/2.0/Tools/grooveTelespace/" + (string)i_Space.Attribute("ID")
 			};
 		}
@@ -38,9 +35,8 @@ namespace GrooveHost
 		{
 			if (string.IsNullOrEmpty(i_Name)) throw new Exception("A space needs a name");
 			XElement identity = IdentityElement(i_IdentityURL);
-			string now = XmlConvert.ToString(DateTime.Now, XmlDateTimeSerializationMode.Unspecified);
 			XElement space = new XElement("Space", new XAttribute("ID", Guid.NewGuid().ToString()), new XAttribute("Name", i_Name),
-				new XAttribute("Description", i_Description ?? ""), new XAttribute("Created", now), new XAttribute("Modified", now),
+				new XAttribute("Description", i_Description ?? ""),
 				new XAttribute("Type", string.IsNullOrEmpty(i_Type) ? GenericSpaceType : i_Type));
 			identity.Add(space);
 			QueueEvent("urn:groove-net:Space2Event", SpacesURIOf(identity), "SpaceAddEventData", new GrooveSpaceAddEventData { Space = ToSpace(space) });

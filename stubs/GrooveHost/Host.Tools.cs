@@ -20,7 +20,7 @@ namespace GrooveHost
 			string path = "/grooveTelespace/" + (string)i_Tool.Parent.Attribute("ID") + "/" + (string)i_Tool.Attribute("ID");
 			return new Tool
 			{
-				ID = (string)i_Tool.Attribute("ID"), Name = (string)i_Tool.Attribute("Name"), Type = (string)i_Tool.Attribute("Type"),
+				Name = (string)i_Tool.Attribute("Name"), Type = (string)i_Tool.Attribute("Type"),
 				URI = "/GWS/Groove/2.0/Tools" + path, Data = "/GWS/Groove/2.0/" + (string)i_Tool.Attribute("Type") + path
 			};
 		}
@@ -46,7 +46,7 @@ namespace GrooveHost
 			foreach (XElement file in i_Container.Elements("File"))
 				o_Files.Add(new Files.File
 				{
-					ID = (string)file.Attribute("ID"), Name = (string)file.Attribute("Name"), DisplayName = (string)file.Attribute("Name"),
+					Name = (string)file.Attribute("Name"), DisplayName = (string)file.Attribute("Name"),
 					ParentFolderID = i_FolderID, URI = i_DataURI + "/" + (string)file.Attribute("ID"), LaunchURI = i_DataURI + "/" + (string)file.Attribute("ID"),
 					Created = DateOf(file, "Created"), CreatedBy = (string)file.Attribute("CreatedBy"),
 					Modified = DateOf(file, "Modified"), ModifiedBy = (string)file.Attribute("ModifiedBy")
@@ -56,7 +56,7 @@ namespace GrooveHost
 				o_Folders.Add(new Files.Folder
 				{
 					ID = (string)folder.Attribute("ID"), DisplayName = (string)folder.Attribute("Name"),
-					ParentFolderID = i_FolderID, URI = i_DataURI + "/" + (string)folder.Attribute("ID")
+					ParentFolderID = i_FolderID
 				});
 				if (i_Recursive)
 					AddFilesContent(folder, (string)folder.Attribute("ID"), i_DataURI, true, o_Folders, o_Files);
@@ -70,7 +70,7 @@ namespace GrooveHost
 			Func<Request, string> dataURI = request => ToTool(ToolElement(request.Path, i_Type)).Data;
 			Register(ns + "ReadForms", request => ToolElement(request.Path, i_Type).Elements("Form").Select(form => new Forms.Form
 			{
-				ID = (string)form.Attribute("ID"), Name = (string)form.Attribute("Name"), URI = dataURI(request) + "/" + (string)form.Attribute("ID")
+				Name = (string)form.Attribute("Name"), URI = dataURI(request) + "/" + (string)form.Attribute("ID")
 			}).ToArray());
 			Register(ns + "ReadToolProperties", request =>
 			{
@@ -106,7 +106,7 @@ namespace GrooveHost
 				string dataURI = ToTool(tool).Data;
 				var folders = new List<Files.Folder>
 				{
-					new Files.Folder { ID = (string)tool.Attribute("ID"), DisplayName = (string)tool.Attribute("Name"), ParentFolderID = "", URI = dataURI }
+					new Files.Folder { ID = (string)tool.Attribute("ID"), DisplayName = (string)tool.Attribute("Name"), ParentFolderID = "" }
 				};
 				var files = new List<Files.File>();
 				AddFilesContent(tool, (string)tool.Attribute("ID"), dataURI, (bool)request.Args[0], folders, files);
@@ -117,7 +117,7 @@ namespace GrooveHost
 				XElement tool = ToolElement(request.Path, "Calendar");
 				return tool.Elements("Entry").Select(entry => new Calendar.CalendarEntry
 				{
-					ID = (string)entry.Attribute("ID"), URI = ToTool(tool).Data + "/" + (string)entry.Attribute("ID"),
+					URI = ToTool(tool).Data + "/" + (string)entry.Attribute("ID"),
 					Description = (string)entry.Attribute("Description"), Details = entry.Value,
 					Start = DateOf(entry, "Start"), End = DateOf(entry, "End"),
 					Created = DateOf(entry, "Created"), CreatedBy = (string)entry.Attribute("CreatedBy"),
@@ -129,7 +129,7 @@ namespace GrooveHost
 				XElement tool = ToolElement(request.Path, "Discussion");
 				return tool.Elements("Entry").Select(entry => new Discussion.DiscussionEntry
 				{
-					ID = (string)entry.Attribute("ID"), URI = ToTool(tool).Data + "/" + (string)entry.Attribute("ID"),
+					URI = ToTool(tool).Data + "/" + (string)entry.Attribute("ID"),
 					Subject = (string)entry.Attribute("Subject"), Body = entry.Value,
 					Created = DateOf(entry, "Created"), CreatedBy = (string)entry.Attribute("CreatedBy"),
 					Modified = DateOf(entry, "Modified"), ModifiedBy = (string)entry.Attribute("ModifiedBy")

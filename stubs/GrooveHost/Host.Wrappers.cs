@@ -38,7 +38,6 @@ namespace GrooveHost
 		XElement ReplyOf(XElement i_Message, string i_Subject, string i_Body, int i_AttachmentType, string[] i_Attachments, bool i_ToSender)
 		{
 			XElement message = new XElement("Message", new XAttribute("ID", Guid.NewGuid().ToString()), new XAttribute("Category", "Sent"), new XAttribute("Subject", i_Subject ?? ""),
-				new XAttribute("Created", XmlConvert.ToString(DateTime.Now, XmlDateTimeSerializationMode.Unspecified)),
 				new XElement("Sender", i_Message.Element("Recipient").Attributes()),
 				i_ToSender ? new XElement("Recipient", i_Message.Element("Sender").Attributes()) : null, new XElement("Body", i_Body),
 				(i_Attachments ?? new string[0]).Select(path => new XElement("Attachment", new XAttribute("DisplayName", Path.GetFileName(path)),

@@ -33,7 +33,6 @@ namespace GrooveWebServicesV12Helpers.GrooveCalendarWebService
 	[XmlType(Namespace = "http://webservices.groove.net/Groove/2.0/Calendar/")]
 	public class CalendarEntry
 	{
-		public string ID;
 		public string URI;
 		public string Description;
 		public string Details;

@@ -50,6 +50,5 @@ namespace GrooveWebServicesV12Helpers.GrooveContactsWebService
 	{
 		public string URI;
 		public string Name;
-		public string Email;
 	}
 }

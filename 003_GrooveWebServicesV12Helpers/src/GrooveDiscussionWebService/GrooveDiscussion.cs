@@ -33,7 +33,6 @@ namespace GrooveWebServicesV12Helpers.GrooveDiscussionWebService
 	[XmlType(Namespace = "http://webservices.groove.net/Groove/2.0/Discussion/")]
 	public class DiscussionEntry
 	{
-		public string ID;
 		public string URI;
 		public string Subject;
 		public string Body;

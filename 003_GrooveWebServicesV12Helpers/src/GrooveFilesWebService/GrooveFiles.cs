@@ -43,13 +43,11 @@ namespace GrooveWebServicesV12Helpers.GrooveFilesWebService
 		public string ID;
 		public string DisplayName;
 		public string ParentFolderID;
-		public string URI;
 	}
 
 	[XmlType(Namespace = "http://webservices.groove.net/Groove/2.0/Files/")]
 	public class File
 	{
-		public string ID;
 		public string Name;
 		public string DisplayName;
 		public string ParentFolderID;

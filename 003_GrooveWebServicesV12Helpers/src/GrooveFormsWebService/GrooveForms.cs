@@ -49,7 +49,6 @@ namespace GrooveWebServicesV12Helpers.GrooveFormsWebService
 	[XmlType(Namespace = "http://webservices.groove.net/Groove/2.0/Forms/")]
 	public class Form
 	{
-		public string ID;
 		public string URI;
 		public string Name;
 	}

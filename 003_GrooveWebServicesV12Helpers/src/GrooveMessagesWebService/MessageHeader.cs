@@ -18,7 +18,5 @@ namespace GrooveWebServicesV12Helpers.GrooveMessagesWebService
 		public bool HasAttachments { get; set; }
 
 		public bool IsVoice { get; set; }
-
-		public System.DateTime Created { get; set; }
 	}
 }

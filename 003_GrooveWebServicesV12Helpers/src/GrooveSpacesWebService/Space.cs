@@ -11,12 +11,6 @@ namespace GrooveWebServicesV12Helpers.GrooveSpacesWebService
 
 		public string Description { get; set; }
 
-		public System.DateTime Created { get; set; }
-
-		public System.DateTime Modified { get; set; }
-
-		public string Type { get; set; }
-
 		public string ToolsURI { get; set; }
 	}
 }

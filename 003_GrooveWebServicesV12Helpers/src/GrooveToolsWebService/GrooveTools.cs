@@ -28,7 +28,6 @@ namespace GrooveWebServicesV12Helpers.GrooveToolsWebService
 	[XmlType(Namespace = "http://webservices.groove.net/Groove/2.0/Tools/")]
 	public class Tool
 	{
-		public string ID;
 		public string Name;
 		public string Type;
 		public string URI;
