@@ -65,7 +65,7 @@ namespace DevExpress.XtraBars
 
         protected IEnumerable<ToolStripItem> Links { get { return links; } }
 
-        private void UpdateLinks()
+        protected void UpdateLinks()
         {
             foreach (ToolStripItem link in links) UpdateLink(link);
         }
@@ -100,7 +100,7 @@ namespace DevExpress.XtraBars
             {
                 if (down == value) return;
                 down = value;
-                foreach (ToolStripItem link in Links) UpdateLink(link);
+                UpdateLinks();
                 if (DownChanged != null && (Manager == null || !Manager.IsLoading))
                     DownChanged(this, new ItemClickEventArgs(this));
             }

@@ -2,7 +2,6 @@
 using System;
 using System.IO;
 using System.Linq;
-using System.Xml;
 using System.Xml.Linq;
 using GrooveWebServicesV12Helpers.GrooveEventsWebService;
 using GrooveWebServicesV12Helpers.GrooveSpacesWebService;

@@ -67,11 +67,15 @@ namespace GrooveHost
 		void RegisterForms(string i_Type)
 		{
 			string ns = Ns(i_Type);
-			Func<Request, string> dataURI = request => ToTool(ToolElement(request.Path, i_Type)).Data;
-			Register(ns + "ReadForms", request => ToolElement(request.Path, i_Type).Elements("Form").Select(form => new Forms.Form
+			Register(ns + "ReadForms", request =>
 			{
-				Name = (string)form.Attribute("Name"), URI = dataURI(request) + "/" + (string)form.Attribute("ID")
-			}).ToArray());
+				XElement tool = ToolElement(request.Path, i_Type);
+				string dataURI = ToTool(tool).Data;
+				return tool.Elements("Form").Select(form => new Forms.Form
+				{
+					Name = (string)form.Attribute("Name"), URI = dataURI + "/" + (string)form.Attribute("ID")
+				}).ToArray();
+			});
 			Register(ns + "ReadToolProperties", request =>
 			{
 				string template = (string)ToolElement(request.Path, i_Type).Attribute("DesignTemplateName");
@@ -115,9 +119,10 @@ namespace GrooveHost
 			Register(Ns("Calendar") + "Read", request =>
 			{
 				XElement tool = ToolElement(request.Path, "Calendar");
+				string dataURI = ToTool(tool).Data;
 				return tool.Elements("Entry").Select(entry => new Calendar.CalendarEntry
 				{
-					URI = ToTool(tool).Data + "/" + (string)entry.Attribute("ID"),
+					URI = dataURI + "/" + (string)entry.Attribute("ID"),
 					Description = (string)entry.Attribute("Description"), Details = entry.Value,
 					Start = DateOf(entry, "Start"), End = DateOf(entry, "End"),
 					Created = DateOf(entry, "Created"), CreatedBy = (string)entry.Attribute("CreatedBy"),
@@ -127,9 +132,10 @@ namespace GrooveHost
 			Register(Ns("Discussion") + "Read", request =>
 			{
 				XElement tool = ToolElement(request.Path, "Discussion");
+				string dataURI = ToTool(tool).Data;
 				return tool.Elements("Entry").Select(entry => new Discussion.DiscussionEntry
 				{
-					URI = ToTool(tool).Data + "/" + (string)entry.Attribute("ID"),
+					URI = dataURI + "/" + (string)entry.Attribute("ID"),
 					Subject = (string)entry.Attribute("Subject"), Body = entry.Value,
 					Created = DateOf(entry, "Created"), CreatedBy = (string)entry.Attribute("CreatedBy"),
 					Modified = DateOf(entry, "Modified"), ModifiedBy = (string)entry.Attribute("ModifiedBy")

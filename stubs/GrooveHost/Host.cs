@@ -310,7 +310,8 @@ namespace GrooveHost
 
 		public static string LastSegment(string i_Path)
 		{
-			return i_Path.TrimEnd('/').Substring(i_Path.TrimEnd('/').LastIndexOf('/') + 1);
+			string path = i_Path.TrimEnd('/');
+			return path.Substring(path.LastIndexOf('/') + 1);
 		}
 
 		#endregion
