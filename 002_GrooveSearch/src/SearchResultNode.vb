@@ -63,15 +63,16 @@ Public Class SearchResultNode
 
 
         For Each objIdentity As GrooveWebServicesV12Helpers.Identity In _objAccount.AccountInfo.Identities
+            ProgressPercent = 10
             For Each objSpace As GrooveWebServicesV12Helpers.Space In objIdentity.StandardSpaces
                 ' Cancellation is checked once per workspace. A cancelled run raises SearchEnds
                 ' and returns without adding the timing text or opening a results window.
                 If Not objParent.CancelSearch Then
                     Try
                         ' The step depends on the current identity's workspace count. For example,
-                        ' 4 workspaces add 25 each: 10 becomes 35, 60, 85, 110. The value is not
-                        ' reset between identities.
-                        ProgressPercent = ProgressPercent + (100 / objIdentity.StandardSpaces.Count)
+                        ' 4 workspaces add 22 each: 10 becomes 32, 54, 76, 98. The value starts
+                        ' again at 10 for each identity.
+                        ProgressPercent = ProgressPercent + (90 \ objIdentity.StandardSpaces.Count)
                         RaiseEvent SearchProgress("Searching Workspace: " & objSpace.Name, ProgressPercent)
                         If GetSearchCriteria.ShouldSearchByWorkspace Then
                             ' Workspaces are matched against the filter list by URI only.

@@ -15,6 +15,7 @@ Public Class frmGrooveSearch
     Private WithEvents objSearchNode As SearchResultNode
     Public Event AccountChanged()
     Private _boolCancelSearch As Boolean = False
+    Private _boolReloadSpaces As Boolean = False
 
     Private Sub frmGrooveSearch_AccountChanged() Handles Me.AccountChanged
         tmrInitialize.Enabled = True
@@ -40,9 +41,11 @@ Public Class frmGrooveSearch
 
     Public Sub InitializeSpaceList()
         ' RunWorkerAsync throws if the worker is still busy, so a reload requested during a load
-        ' is skipped.
+        ' runs when that load completes.
         If Not BGWorkerLoadWorkSpace.IsBusy Then
             BGWorkerLoadWorkSpace.RunWorkerAsync()
+        Else
+            _boolReloadSpaces = True
         End If
 
     End Sub
@@ -59,10 +62,16 @@ Public Class frmGrooveSearch
     End Sub
 
     Private Sub BGWorkerLoadWorkSpace_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BGWorkerLoadWorkSpace.RunWorkerCompleted
-        ' The list is cleared even when no result comes back. The workspace filter group is then
-        ' disabled.
+        ' A load overtaken by a reload is dropped, and the reload starts.
+        If _boolReloadSpaces Then
+            _boolReloadSpaces = False
+            InitializeSpaceList()
+            Exit Sub
+        End If
+        ' The list is cleared even when the load failed or no result came back. The workspace
+        ' filter group is then disabled.
         chkListWorkspaces.Items.Clear()
-        If Not IsNothing(e.Result) Then
+        If IsNothing(e.Error) AndAlso Not IsNothing(e.Result) Then
             For Each objSpace As Space In e.Result
                 chkListWorkspaces.Items.Add(objSpace.Name, CheckState.Checked, True)
             Next
@@ -216,7 +225,7 @@ Public Class frmGrooveSearch
         ' Assigning a new node to the WithEvents field unhooks the handlers from the previous
         ' search's node. Only the latest search raises events here.
         objSearchNode = New SearchResultNode(objSearchCriteria, objGrvAccount)
-        SearchResults.SearchResultTree.TopNode.Nodes.Add(objSearchNode)
+        SearchResults.SearchResultTree.Nodes(0).Nodes.Add(objSearchNode)
         objSearchNode.StartSearch(Me)
         Application.DoEvents()
         objSearchNode.ExpandAll()

@@ -152,11 +152,11 @@ Public Class frmSearchResults
                 If Not IsNothing(identity) Then
 
                     If strType = "File" Then
-                        ' A failed launch is ignored, so the user sees nothing happen.
+                        ' A failed launch is shown to the user with its cause.
                         Try
                             Local.LaunchFile(identity, strURI, "edit", True)
                         Catch ex As Exception
-
+                            evdaTix.Framework.CustomMessages.DialogWindow.ShowUserErrorMessage(ex.Message)
                         End Try
                     ElseIf strType = "Discussion" Or strType = "Forms" Or strType = "IssueTracker" Then
 

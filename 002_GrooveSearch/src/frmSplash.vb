@@ -59,6 +59,7 @@ Public Class frmSplash
                         LoadGrooveWindow(New GrvAccount(objGrooveAccount))
                     Else
                         CustomMessages.DialogWindow.ShowUserErrorMessage("Error occured accessing groove services. You have single account and couldn't login successfully." & vbCrLf & "Groove Search will now exit.")
+                        Me.Close()
                     End If
                 Next
 
@@ -66,10 +67,12 @@ Public Class frmSplash
             Case Else
                 For Each objGrooveAccount As GrooveWebServicesV12Helpers.Account In Account.GetAccounts(objContext)
                     ' A default account that logs in opens the search window at once. The call
-                    ' blocks until that window closes.
+                    ' blocks until that window closes and then closes the splash, so nothing more
+                    ' is done here.
                     If objGrooveAccount.URI = objGrvSrchEnvironment.DefaultAccountURI Then
                         If CheckAccountLoginSuccess(objGrooveAccount) Then
                             LoadGrooveWindow(New GrvAccount(objGrooveAccount))
+                            Exit Sub
                         End If
                     End If
                     'Fetch all the accounts for selection

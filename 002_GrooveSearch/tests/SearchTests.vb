@@ -36,6 +36,19 @@ Public Class SearchTests
         Assert.Equal({"Attachments (1)"}, Texts(node.Nodes(0)))
     End Sub
 
+    <Fact> Public Sub NewSearchGoesUnderTheRootWhenTheTreeIsScrolled()
+        Dim first = fx.Search("budget")
+        fx.Search("budget")
+        Dim tree = fx.SearchForm.SearchResults.SearchResultTree
+        fx.OnUI(Sub()
+                    tree.TopNode = first
+                    Assert.Same(first, tree.TopNode)
+                End Sub)
+        Dim node = fx.Search("seed")
+        Assert.NotNull(node)
+        Assert.Same(tree.Nodes(0), node.Parent)
+    End Sub
+
     <Fact> Public Sub ContainsAndStartsWith()
         Assert.Contains("campaign-budget.xls", Names(fx.Search("udget")))
         Assert.Empty(Names(fx.Search("udget", Sub(f) f.RadioGrpText.EditValue = "StartsWith")))

@@ -39,6 +39,8 @@ Public Class WindowTests
                                                                            splash.Show()
                                                                            HostFixture.WaitUntil(Function() splash.IsDisposed)
                                                                        End Sub, AddressOf Loaded, Sub(f) captions.Add(f.mnuItemAccount.Caption))
+                        ' The closed splash lists no more accounts after the default one.
+                        Assert.Equal({"Alice Archer"}, splash.cmbAccount.Properties.Items.Cast(Of Object)().Select(Function(a) a.ToString()).ToArray())
                     End Sub)
             Assert.Equal({"Warning: You have to select atleast one account."}, seen)
             Assert.Equal({"Current Account: Bob Baker", "Current Account: Bob Baker"}, captions)
@@ -47,6 +49,59 @@ Public Class WindowTests
             settings.LastAccountURI = saved
             settings.Save()
         End Try
+    End Sub
+
+    ''' <summary>Takes Alice's identities out of the host's data (her spaces cannot be read), runs action, puts them back.</summary>
+    Private Sub WithoutAliceIdentities(action As Action)
+        Dim alice = fx.Host.Data.Root.Element("Account")
+        Dim identities = alice.Elements("Identity").ToList()
+        SyncLock fx.Host.Data
+            identities.Remove()
+        End SyncLock
+        Try
+            action()
+        Finally
+            SyncLock fx.Host.Data
+                alice.AddFirst(identities)
+            End SyncLock
+        End Try
+    End Sub
+
+    <Fact> Public Sub SplashExitsWhenTheOnlyAccountCannotBeRead()
+        Dim bob = fx.Host.Data.Root.Elements("Account").Last()
+        Dim seen As List(Of String) = Nothing
+        WithoutAliceIdentities(Sub()
+                                   SyncLock fx.Host.Data
+                                       bob.Remove()
+                                   End SyncLock
+                                   Try
+                                       fx.OnUI(Sub()
+                                                   Dim splash As New frmSplash()
+                                                   seen = HostFixture.Answer("OK", Sub()
+                                                                                       splash.Show()
+                                                                                       HostFixture.WaitUntil(Function() splash.IsDisposed)
+                                                                                   End Sub)
+                                               End Sub)
+                                   Finally
+                                       SyncLock fx.Host.Data
+                                           fx.Host.Data.Root.Add(bob)
+                                       End SyncLock
+                                   End Try
+                               End Sub)
+        Assert.Equal({"Error: Error occured accessing groove services. You have single account and couldn't login successfully." & vbCrLf & "Groove Search will now exit."}, seen)
+    End Sub
+
+    <Fact> Public Sub WorkspaceListThatCannotBeReadDisablesTheFilter()
+        Dim f = fx.SearchForm
+        WithoutAliceIdentities(Sub() fx.OnUI(Sub()
+                                                 f.InitializeSpaceList()
+                                                 HostFixture.WaitUntil(Function() Not f.grpGrooveFilterOptions.Enabled)
+                                                 Assert.Empty(f.chkListWorkspaces.Items)
+                                             End Sub))
+        fx.OnUI(Sub()
+                    f.InitializeSpaceList()
+                    HostFixture.WaitUntil(Function() f.grpGrooveFilterOptions.Enabled AndAlso f.chkListWorkspaces.Items.Cast(Of Object)().Count() = 4)
+                End Sub)
     End Sub
 
     <Fact> Public Sub AccountMenuSwitchesTheAccountAndReloads()

@@ -24,16 +24,15 @@ namespace GrooveWebServicesV12Helpers {
 
 
 		Account m_Account;
-		Contact [] m_FetchedContacts;
-		ContactSummary [] m_SearchedContactSummaries;
 		GrooveWebServicesV12Helpers.GrooveContactsWebService.ContactDirectory
 			m_ContactDirectory;
 
 		/// <summary>
-		/// Shared by Search and Fetch. A call nested through DoEvents overwrites it and can end the
-		/// outer wait early.
+		/// The results of each waiting Search or Fetch, keyed by its eventURL, the subscription ID
+		/// that its event carries. A call nested through DoEvents therefore neither ends the outer
+		/// wait nor takes or clears its results.
 		/// </summary>
-		bool m_WaitingForEvent;
+		Hashtable m_ResultsByEventURL = Hashtable.Synchronized(new Hashtable());
 		
 		public ContactDirectory(
 			Account i_Account,
@@ -69,9 +68,6 @@ namespace GrooveWebServicesV12Helpers {
 
 
 		public ContactSummary [] Search(string i_Query, int i_TimeToWaitInSeconds) {
-			// Cleared first so that a timeout, or an event with no results, returns null instead
-			// of the previous call's results.
-			m_SearchedContactSummaries = null;
 			GrooveContacts contactsWebService = Contact.CreateInitializedContactsWebService(m_Account.IdentityURL, "/GWS/Groove/2.0/Contacts/",
 				m_Account.Context);
 			DateTime startTime = DateTime.Now;
@@ -86,26 +82,25 @@ namespace GrooveWebServicesV12Helpers {
 			EventManager.AddEventListener(m_Account.Context, m_Account.IdentityURL, "urn:groove-net:ContactDirectoryEvent", "", EventManager.s_EventURI,
 				eventURL, 1, this);
 
-			m_WaitingForEvent = true;
 			try {
 				// The deadline reuses startTime. A zero or negative wait skips the loop, so the
 				// result is whatever arrived before this point, usually null.
 				startTime = DateTime.Now.AddSeconds(i_TimeToWaitInSeconds);
-				// Polls every 100 ms while pumping the message queue, so the UI stays responsive
-				// and ProcessEvent can run on this thread to clear the flag. Ends when an event
-				// arrives or the deadline passes.
-				while (m_WaitingForEvent && startTime > DateTime.Now) {
+				// Polls every 100 ms while pumping the message queue, so the UI stays responsive.
+				// Ends when ProcessEvent has stored this call's event or the deadline passes.
+				while (!m_ResultsByEventURL.ContainsKey(eventURL) && startTime > DateTime.Now) {
 					Application.DoEvents();
 					Thread.Sleep(100);
 				}
-				m_WaitingForEvent = false;
 			}
 			finally {
 				// The listener is removed even when the wait throws, so a later call on the same
 				// eventURL is not delivered to this instance.
 				EventManager.RemoveEventListener(eventURL, this);
 			}
-			return m_SearchedContactSummaries;
+			ContactSummary [] contactSummaries = m_ResultsByEventURL[eventURL] as ContactSummary [];
+			m_ResultsByEventURL.Remove(eventURL);
+			return contactSummaries;
 		}
 
 
@@ -125,7 +120,6 @@ namespace GrooveWebServicesV12Helpers {
 		}
 
 		public Contact [] Fetch(string [] i_ContactURIs, int i_TimeToWaitInSeconds) {
-			m_FetchedContacts = null;
 			GrooveContacts contactsWebService = Contact.CreateInitializedContactsWebService(m_Account.IdentityURL, "/GWS/Groove/2.0/Contacts/",
 				m_Account.Context);
 			DateTime startTime = DateTime.Now;
@@ -138,27 +132,28 @@ namespace GrooveWebServicesV12Helpers {
 			EventManager.AddEventListener(m_Account.Context, m_Account.IdentityURL, "urn:groove-net:ContactDirectoryEvent", "", EventManager.s_EventURI,
 				eventURL, 1, this);
 
-			m_WaitingForEvent = true;
 			try {
 				startTime = DateTime.Now.AddSeconds(i_TimeToWaitInSeconds);
-				while (m_WaitingForEvent && startTime > DateTime.Now) {
+				while (!m_ResultsByEventURL.ContainsKey(eventURL) && startTime > DateTime.Now) {
 					Application.DoEvents();
 					Thread.Sleep(100);
 				}
-				m_WaitingForEvent = false;
 			}
 			finally {
 				EventManager.RemoveEventListener(eventURL, this);
 			}
-			return m_FetchedContacts;
+			Contact [] contacts = m_ResultsByEventURL[eventURL] as Contact [];
+			m_ResultsByEventURL.Remove(eventURL);
+			return contacts;
 		}
 
 
 		/// <summary>
-		/// Any event clears m_WaitingForEvent, including an unrecognized type, so the waiting call
-		/// ends with whatever results are stored at that moment.
+		/// Any event ends the wait of the call whose eventURL it carries, including an
+		/// unrecognized type, which stores no results.
 		/// </summary>
 		public void ProcessEvent(GrooveEventsWebService.Event i_Event) {
+			object results = null;
 			switch (i_Event.EventType) {
 				case "ContactFetchResultsEventData": {
 					ArrayList contactArrayList = new ArrayList();
@@ -173,10 +168,10 @@ namespace GrooveWebServicesV12Helpers {
 							contactArrayList.Add(contact);
 						}
 					}
-					// An empty or null list leaves the field null, so callers cannot tell "no
-					// matches" from a timeout.
+					// An empty or null list stores null, so callers cannot tell "no matches" from a
+					// timeout.
 					if (contactArrayList.Count > 0)
-						m_FetchedContacts = (Contact []) contactArrayList.ToArray(typeof (Contact));
+						results = (Contact []) contactArrayList.ToArray(typeof (Contact));
 					break;
 				}
 				case "ContactSearchResultsEventData": {
@@ -195,7 +190,7 @@ namespace GrooveWebServicesV12Helpers {
 						}
 					}
 					if (contactSummaryArrayList.Count > 0)
-						m_SearchedContactSummaries = (ContactSummary []) contactSummaryArrayList.ToArray(typeof (ContactSummary));
+						results = (ContactSummary []) contactSummaryArrayList.ToArray(typeof (ContactSummary));
 					break;
 				}
 				default:
@@ -203,7 +198,7 @@ namespace GrooveWebServicesV12Helpers {
 						i_Event.EventType);
 					break;
 			}
-			m_WaitingForEvent = false;
+			m_ResultsByEventURL[i_Event.SubscriptionID] = results;
 		}
 	}
 }

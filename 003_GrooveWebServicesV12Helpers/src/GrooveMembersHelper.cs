@@ -33,7 +33,7 @@ namespace GrooveWebServicesV12Helpers
 		{
 			try
 			{
-				ws.CreateAsync("","","");
+				ws.CreateAsync(x.ToString(),"","");
 			}
 			catch (Exception ex)
 			{

@@ -47,6 +47,8 @@ namespace GrooveWebServicesV12Helpers
 		public Identity(Identity i_Identity, Context i_Context)
 			: base (i_Identity.Name, i_Identity.URI, i_Identity.IdentityURL, i_Context)
 		{
+			m_Identity = i_Identity.m_Identity;
+			m_Account = i_Identity.m_Account;
 		}
 
 		#endregion
@@ -165,13 +167,13 @@ namespace GrooveWebServicesV12Helpers
 		}
 
 		/// <summary>
-		/// The message is created at the account's messages URI, so m_Account must be set; Create
-		/// returns the URI of the new message.
+		/// The message is created at the account's messages URI, read through the Account property;
+		/// Create returns the URI of the new message.
 		/// </summary>
 		public string SendMessage(MessageHeader i_MessageHeader, MessageContent i_MessageContent)
 		{
 			// Create the web mehod objects
-			GrooveMessages grooveMessages = GetInitializedMessagesWebService(m_Account.MessagesURI);
+			GrooveMessages grooveMessages = GetInitializedMessagesWebService(Account.MessagesURI);
 
 			// Execute the web method
 			DateTime start = DateTime.Now;
@@ -620,7 +622,7 @@ namespace GrooveWebServicesV12Helpers
 			// overloads use.
 			string eventClass = (!string.IsNullOrEmpty(i_EventClass) ? i_EventClass : "urn:groove-net:Tool2Event");
 			string callbackURI = (!string.IsNullOrEmpty(i_CallbackURI) ? i_CallbackURI : EventManager.s_EventURI);
-			string query = (!string.IsNullOrEmpty(i_EventClass) ? i_Query : "");
+			string query = (!string.IsNullOrEmpty(i_Query) ? i_Query : "");
 			return this.int_AddAggregatedToolEventListener(eventClass, callbackURI, 
 				null, query, 8, i_IGrooveWebServicesEventCallback);
 		}
@@ -629,7 +631,7 @@ namespace GrooveWebServicesV12Helpers
 		{
 			string eventClass = (!string.IsNullOrEmpty(i_EventClass) ? i_EventClass : "urn:groove-net:Tool2Event");
 			string callbackURI = (!string.IsNullOrEmpty(i_CallbackURI) ? i_CallbackURI : EventManager.s_EventURI);
-			string query = (!string.IsNullOrEmpty(i_EventClass) ? i_Query : "");
+			string query = (!string.IsNullOrEmpty(i_Query) ? i_Query : "");
 			return this.int_AddAggregatedToolEventListener(eventClass, callbackURI, 
 				null, query, i_TimeToLive, i_IGrooveWebServicesEventCallback);
 		}
@@ -643,7 +645,7 @@ namespace GrooveWebServicesV12Helpers
 				throw new System.ArgumentException("Invalid subscription id!");
 			string eventClass = (!string.IsNullOrEmpty(i_EventClass) ? i_EventClass : "urn:groove-net:Tool2Event");
 			string callbackURI = (!string.IsNullOrEmpty(i_CallbackURI) ? i_CallbackURI : EventManager.s_EventURI);
-			string query = (!string.IsNullOrEmpty(i_EventClass) ? i_Query : "");
+			string query = (!string.IsNullOrEmpty(i_Query) ? i_Query : "");
 			this.int_AddAggregatedToolEventListener(eventClass, callbackURI, 
 				i_SubscriptionID, query, 8, i_IGrooveWebServicesEventCallback);
 		}
@@ -654,7 +656,7 @@ namespace GrooveWebServicesV12Helpers
 				throw new System.ArgumentException("Invalid subscription id!");
 			string eventClass = (!string.IsNullOrEmpty(i_EventClass) ? i_EventClass : "urn:groove-net:Tool2Event");
 			string callbackURI = (!string.IsNullOrEmpty(i_CallbackURI) ? i_CallbackURI : EventManager.s_EventURI);
-			string query = (!string.IsNullOrEmpty(i_EventClass) ? i_Query : "");
+			string query = (!string.IsNullOrEmpty(i_Query) ? i_Query : "");
 			this.int_AddAggregatedToolEventListener(eventClass, callbackURI, 
 				i_SubscriptionID, query, i_TimeToLive, i_IGrooveWebServicesEventCallback);
 		}
@@ -849,7 +851,7 @@ namespace GrooveWebServicesV12Helpers
 					string uri = this.URI;
 					int i = uri.LastIndexOf("/") + 1;
 					uri = uri.Substring(i);
-					m_BindableURL = m_Account.BindableURL + "/Identity#" + uri;
+					m_BindableURL = Account.BindableURL + "/Identity#" + uri;
 				}
 				return m_BindableURL;
 			}

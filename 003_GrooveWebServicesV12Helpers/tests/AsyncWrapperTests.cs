@@ -143,9 +143,10 @@ namespace GrooveWebServicesV12Helpers.Tests
 			{
 				GrooveMembersWebService.Members ws = helper.GetService;
 				Ok(Run<AsyncCompletedEventArgs>(h => ws.CreateCompleted += (s, e) => h(e), () => helper.Create(member)));
+				Assert.NotNull(Item("Member", member));
 				Ok(Run<AsyncCompletedEventArgs>(h => ws.EnterSpaceCompleted += (s, e) => h(e), () => helper.EnterSpace(member, ApolloID)));
 				Ok(Run<AsyncCompletedEventArgs>(h => ws.EnterToolCompleted += (s, e) => h(e), () => helper.EnterTool(member, tool)));
-				Assert.Equal(2, m_Fixture.Host.Data.Root.Elements("Member").Count(m => (string)m.Attribute("ID") == member.ToString()));
+				Assert.Equal(3, m_Fixture.Host.Data.Root.Elements("Member").Count(m => (string)m.Attribute("ID") == member.ToString()));
 				Ok(Run<AsyncCompletedEventArgs>(h => ws.ExitToolCompleted += (s, e) => h(e), () => helper.ExitTool(member, tool)));
 				Ok(Run<AsyncCompletedEventArgs>(h => ws.ExitSpaceCompleted += (s, e) => h(e), () => helper.ExitSpace(member, ApolloID)));
 				Ok(Run<AsyncCompletedEventArgs>(h => ws.EnterSpaceCompleted += (s, e) => h(e), () => helper.EnterSpace(member, ApolloID)));

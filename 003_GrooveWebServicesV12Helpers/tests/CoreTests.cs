@@ -131,6 +131,12 @@ namespace GrooveWebServicesV12Helpers.Tests
 			Assert.Equal("Alice Archer (Work)", forward.Header.Recipients.Single().Name);
 			Assert.Equal(Path.GetFileName(file), forward.Content.Attachments.Single().DisplayName);
 
+			// An identity built from its raw record and a context finds its account to send from.
+			Context context = new Context();
+			GrooveAccountsWebService.Identity2 raw = Account.CreateInitializedAccountsWebService(null, "/GWS/Groove/2.0/Accounts/", context).Read()[0].Identities[0];
+			new Identity(raw, context).SendMessage(bob.URI, "Job15 from raw");
+			Assert.Contains(m_Fixture.Bob.Messages, m => m.Content.Body == "Job15 from raw" && m.Header.Sender == "Alice Archer");
+
 			Assert.Throws<SoapException>(() => alice.SendMessage(bob.URI, "Job15 missing", file + ".missing"));
 			File.Delete(file);
 		}
@@ -156,6 +162,10 @@ namespace GrooveWebServicesV12Helpers.Tests
 			Identity identity = alice.Identities[0];
 			string identityID = identity.URI.Substring(identity.URI.LastIndexOf('/') + 1);
 			Assert.Equal(alice.BindableURL + "/Identity#" + identityID, identity.BindableURL);
+			// A copy keeps the raw identity and the account.
+			Identity copy = new Identity(identity, new Context());
+			Assert.Equal(identity.SpacesURI, copy.SpacesURI);
+			Assert.Same(alice, copy.Account);
 
 			Space apollo = identity.StandardSpaces.First(s => s.Name == "Project Apollo");
 			Assert.Equal(identity.BindableURL + "/Space#" + apollo.ID, apollo.BindableURL);

@@ -172,6 +172,15 @@ namespace GrooveWebServicesV12Helpers.Tests
 			Assert.Equal(new[] { "Carol Clark" }, found.Select(c => c.Name));
 			Contact carol = directory.Fetch(found[0].URI);
 			Assert.Equal("Carol Clark", carol.Name);
+
+			// A search started from the UI while another one waits: each gets its own results.
+			ContactSummary[] inner = null;
+			System.Windows.Forms.Timer timer = new System.Windows.Forms.Timer { Interval = 1 };
+			timer.Tick += (s, e) => { timer.Stop(); inner = directory.Search("foster", 15); };
+			timer.Start();
+			found = directory.Search("clark", 15);
+			Assert.Equal(new[] { "Frank Foster" }, inner.Select(c => c.Name));
+			Assert.Equal(new[] { "Carol Clark" }, found.Select(c => c.Name));
 		}
 
 		[Fact]

@@ -92,7 +92,7 @@ namespace GrooveHost
 			});
 
 			ns = Ns("MembersService");
-			Register(ns + "Create", request => null);
+			Register(ns + "Create", request => { Data.Root.Add(new XElement("Member", new XAttribute("ID", (string)request.Args[0]))); return null; });
 			Register(ns + "Delete", request =>
 			{
 				XElement[] members = Data.Root.Elements("Member").Where(m => (string)m.Attribute("ID") == (string)request.Args[0]).ToArray();

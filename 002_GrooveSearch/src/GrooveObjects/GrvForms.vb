@@ -140,9 +140,6 @@ NextRow:
                     ' Records are fetched and matched before the criteria flags below are read, so
                     ' those flags decide only whether a node is added.
                     recordDS = objFormTool.GetFormRecords(objform.URI, False, False).ToDataSet()
-                    If objform.Name = "TestForm" Then
-                        MsgBox("Found")
-                    End If
                     For Each objtbl As DataTable In recordDS.Tables
                         Dim dtTableStructure As DataTable = New DataTable
                         ' Clone the table structure of objtbl

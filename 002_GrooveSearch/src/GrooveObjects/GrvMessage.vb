@@ -72,10 +72,11 @@ Namespace GrooveObjects
                     Else
                         'object level search if content search fails
                         For Each objMsgCont As GrooveWebServicesV12Helpers.MessageContact In objMessage.Header.Recipients
-                            ' Each matching recipient adds its own row and event, so a message
-                            ' with two matching recipients appears twice.
+                            ' The first matching recipient adds the message once; the other
+                            ' recipients are not checked.
                             If (objSearchResultNode.SearchText(objSearchResultNode.GetSearchCriteria.SearchString, objMsgCont.Name)) Then
                                 CreateMessageEntry(objMessage)
+                                Exit For
                             Else
                             End If
                         Next
@@ -95,7 +96,7 @@ Namespace GrooveObjects
 
                 End Try
             Next
-
+            Return enumWorkState.Complete
         End Function
         Public ReadOnly Property ParentAccount() As GrooveWebServicesV12Helpers.Account
             Get

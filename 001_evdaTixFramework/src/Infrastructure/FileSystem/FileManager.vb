@@ -50,7 +50,7 @@ Public Class FileManager
 
             Try
                 objSerialization.Serialize(ms, objectToSave)
-                My.Computer.FileSystem.WriteAllBytes(FilePath, ms.GetBuffer, False)
+                My.Computer.FileSystem.WriteAllBytes(FilePath, ms.ToArray, False)
                 Return CustomTypes.Enumerations.enumWorkState.Complete
             Catch ex As Exception
                 Dim strMessage As String = ex.Message
