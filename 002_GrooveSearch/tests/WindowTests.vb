@@ -70,24 +70,22 @@ Public Class WindowTests
     <Fact> Public Sub SplashExitsWhenTheOnlyAccountCannotBeRead()
         Dim bob = fx.Host.Data.Root.Elements("Account").Last()
         Dim seen As List(Of String) = Nothing
-        WithoutAliceIdentities(Sub()
-                                   SyncLock fx.Host.Data
-                                       bob.Remove()
-                                   End SyncLock
-                                   Try
-                                       fx.OnUI(Sub()
-                                                   Dim splash As New frmSplash()
-                                                   seen = HostFixture.Answer("OK", Sub()
-                                                                                       splash.Show()
-                                                                                       HostFixture.WaitUntil(Function() splash.IsDisposed)
-                                                                                   End Sub)
-                                               End Sub)
-                                   Finally
-                                       SyncLock fx.Host.Data
-                                           fx.Host.Data.Root.Add(bob)
-                                       End SyncLock
-                                   End Try
-                               End Sub)
+        SyncLock fx.Host.Data
+            bob.Remove()
+        End SyncLock
+        Try
+            WithoutAliceIdentities(Sub() fx.OnUI(Sub()
+                                                     Dim splash As New frmSplash()
+                                                     seen = HostFixture.Answer("OK", Sub()
+                                                                                         splash.Show()
+                                                                                         HostFixture.WaitUntil(Function() splash.IsDisposed)
+                                                                                     End Sub)
+                                                 End Sub))
+        Finally
+            SyncLock fx.Host.Data
+                fx.Host.Data.Root.Add(bob)
+            End SyncLock
+        End Try
         Assert.Equal({"Error: Error occured accessing groove services. You have single account and couldn't login successfully." & vbCrLf & "Groove Search will now exit."}, seen)
     End Sub
 
