@@ -2,9 +2,9 @@
 # Builds each test project, runs its tests under Mono and Xvfb one after another, and prints "N passed, N failed, N skipped".
 # One test project per line; its DLL is bin/Debug/net48/<project file name>.dll.
 TEST_PROJECTS=(
-  001_evdaTixFramework/tests/evdaTixFramework.Tests.vbproj
-  003_GrooveWebServicesV12Helpers/tests/GrooveWebServicesV12Helpers.Tests.csproj
-  002_GrooveSearch/tests/GrooveSearch.Tests.vbproj
+  evdaTixFramework/tests/evdaTixFramework.Tests.vbproj
+  GrooveWebServicesV12Helpers/tests/GrooveWebServicesV12Helpers.Tests.csproj
+  GrooveSearch/tests/GrooveSearch.Tests.vbproj
 )
 cd "$(dirname "$0")"
 export MONO_IOMAP=all

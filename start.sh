@@ -4,9 +4,9 @@ set -e
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
 dotnet build stubs/GrooveHost/GrooveHost.csproj -nologo -v q
-dotnet build 002_GrooveSearch/src/GrooveSearch.vbproj -nologo -v q
+dotnet build GrooveSearch/src/GrooveSearch.vbproj -nologo -v q
 mono stubs/GrooveHost/bin/Debug/net48/GrooveHost.exe stubs/GrooveHost/sample-data.xml </dev/null &
 host=$!
 trap 'kill $host 2>/dev/null' EXIT
 sleep 3
-mono 002_GrooveSearch/src/bin/Debug/net48/GrooveSearch.exe
+mono GrooveSearch/src/bin/Debug/net48/GrooveSearch.exe
