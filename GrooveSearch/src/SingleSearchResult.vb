@@ -85,7 +85,7 @@ Public Class SingleSearchResult
         End Set
     End Property
 
-    Public Sub New(ByVal WorkspaceName As String, ByVal ItemName As String, ByVal ToolType As String, ByVal CreatedOn As Date, ByVal ModifiedOn As Date, ByVal URI As String, ByVal IdentityURL As GrooveWebServicesV12Helpers.Identity)
+    Public Sub New(ByVal WorkspaceName As String, ByVal ItemName As String, ByVal ToolType As String, ByVal CreatedOn As Date, ByVal ModifiedOn As Date, ByVal URI As String, ByVal Identity As GrooveWebServicesV12Helpers.Identity)
         _strWorkspaceName = WorkspaceName
         _strItemName = ItemName
         _strToolType = ToolType
@@ -93,6 +93,6 @@ Public Class SingleSearchResult
         _CreatedOn = CreatedOn
         _ModifiedOn = ModifiedOn
         _URI = URI
-        _Identity = IdentityURL
+        _Identity = Identity
     End Sub
 End Class

@@ -53,8 +53,8 @@ Public Class frmGrooveSearch
     Private Sub BGWorkerLoadWorkSpace_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BGWorkerLoadWorkSpace.DoWork
         Dim objSpaces As New List(Of Space)
         ' Runs on the worker thread and reads whichever account is current when the work starts.
-        For Each objIdentities As Identity In objGrvAccount.AccountInfo.Identities
-            For Each objSpace As Space In objIdentities.StandardSpaces
+        For Each objIdentity As Identity In objGrvAccount.AccountInfo.Identities
+            For Each objSpace As Space In objIdentity.StandardSpaces
                 objSpaces.Add(objSpace)
             Next
         Next

@@ -99,7 +99,7 @@ Public Class frmSplash
         Dim cmbSelectedAccount As GrvAccount
         If Not IsNothing(cmbAccount.SelectedItem) Then
             cmbSelectedAccount = CType(cmbAccount.SelectedItem, GrvAccount)
-            If CheckAccountLoginSuccess(CType(cmbSelectedAccount, GrvAccount).AccountInfo) Then
+            If CheckAccountLoginSuccess(cmbSelectedAccount.AccountInfo) Then
                 ' The default is kept in the environment and also saved to user settings, so it
                 ' persists across runs.
                 If chkDefault.Checked Then

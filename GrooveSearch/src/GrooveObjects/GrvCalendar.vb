@@ -81,7 +81,7 @@ Public Class GrvCalendar
 
         ' Raised after the row is added, so handlers already see it in GetNodeData and see the
         ' updated count.
-        RaiseEvent FoundEntry(New SingleSearchResult(objCalendar.CalendarTool.Space.Name, objCalendar.Description, "Calendar", objCalendar.Created, objCalendar.Modified, objCalendar.URI, _objIdentity), CType(Me, IGrooveObject))
+        RaiseEvent FoundEntry(New SingleSearchResult(objCalendar.CalendarTool.Space.Name, objCalendar.Description, "Calendar", objCalendar.Created, objCalendar.Modified, objCalendar.URI, _objIdentity), Me)
         Return enumWorkState.ItemSelect
     End Function
 

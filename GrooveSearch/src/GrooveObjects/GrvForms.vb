@@ -75,9 +75,9 @@ Namespace GrooveObjects
             Dim recordDS As DataSet
             ' Cancel is checked only between forms, so a cancel lets the current form's tables
             ' finish before returning.
-            For Each objform In objFormTool.Forms
+            For Each objForm In objFormTool.Forms
                 If Not objParent.CancelSearch Then
-                    recordDS = objFormTool.GetFormRecords(objform.URI, False, False).ToDataSet()
+                    recordDS = objFormTool.GetFormRecords(objForm.URI, False, False).ToDataSet()
                     For Each objtbl As DataTable In recordDS.Tables
                         ' Copies only column names and types, with no keys or constraints, so the
                         ' source ItemArray values can be added as they are.
@@ -113,12 +113,12 @@ NextRow:
                         Next
                         ' A table with no matching rows adds no node and raises no event.
                         If dtTableStructure.Rows.Count <> 0 Then
-                            If (objform.FormsTool.DesignInitialized) Then                             'Custom Form
+                            If (objForm.FormsTool.DesignInitialized) Then                             'Custom Form
                                 ' This path checks no ShouldSearch flags; every table with matches
                                 ' is added.
-                                Me.AddNewForm(objFormTool, objform.Name, dtTableStructure, objform.FormsTool.ToolProperties.DesignTemplateName)
+                                Me.AddNewForm(objFormTool, objForm.Name, dtTableStructure, objForm.FormsTool.ToolProperties.DesignTemplateName)
                             Else
-                                Me.AddNewForm(objFormTool, objform.Name, dtTableStructure, "")
+                                Me.AddNewForm(objFormTool, objForm.Name, dtTableStructure, "")
                             End If
                         End If
                     Next
@@ -135,11 +135,11 @@ NextRow:
             'create a result and fire an event
             Dim objForm As Forms2.Form
             Dim recordDS As DataSet
-            For Each objform In objFormTool.Forms
+            For Each objForm In objFormTool.Forms
                 If Not objParent.CancelSearch Then
                     ' Records are fetched and matched before the criteria flags below are read, so
                     ' those flags decide only whether a node is added.
-                    recordDS = objFormTool.GetFormRecords(objform.URI, False, False).ToDataSet()
+                    recordDS = objFormTool.GetFormRecords(objForm.URI, False, False).ToDataSet()
                     For Each objtbl As DataTable In recordDS.Tables
                         Dim dtTableStructure As DataTable = New DataTable
                         ' Clone the table structure of objtbl
@@ -167,22 +167,22 @@ NextRow:
 NextRow:
                         Next
                         If dtTableStructure.Rows.Count <> 0 Then
-                            If (objform.FormsTool.DesignInitialized) Then                             'Custom Form
+                            If (objForm.FormsTool.DesignInitialized) Then                             'Custom Form
                                 ' Discussion templates are governed by ShouldSearchDiscussions.
                                 ' Other custom and default forms are governed by ShouldSearchForms
                                 ' and are passed an empty type, so they are reported as "Forms".
-                                If (objform.FormsTool.ToolProperties.DesignTemplateName = "urn:groove.net.platform.tools.forms.CustomizableDiscussion") Then     'CustomDiscussion
+                                If (objForm.FormsTool.ToolProperties.DesignTemplateName = "urn:groove.net.platform.tools.forms.CustomizableDiscussion") Then     'CustomDiscussion
                                     If objSearchResultNode.GetSearchCriteria.ShouldSearchDiscussions Then
-                                        Me.AddNewForm(objFormTool, objform.Name, dtTableStructure, objform.FormsTool.ToolProperties.DesignTemplateName)
+                                        Me.AddNewForm(objFormTool, objForm.Name, dtTableStructure, objForm.FormsTool.ToolProperties.DesignTemplateName)
                                     End If
                                 Else                                                         'Any other Custom form
                                     If objSearchResultNode.GetSearchCriteria.ShouldSearchForms Then
-                                        Me.AddNewForm(objFormTool, objform.Name, dtTableStructure, "")
+                                        Me.AddNewForm(objFormTool, objForm.Name, dtTableStructure, "")
                                     End If
                                 End If
                             Else                                                           'Default Form(s)
                                 If objSearchResultNode.GetSearchCriteria.ShouldSearchForms Then
-                                    Me.AddNewForm(objFormTool, objform.Name, dtTableStructure, "")
+                                    Me.AddNewForm(objFormTool, objForm.Name, dtTableStructure, "")
                                 End If
                             End If
                         End If

@@ -49,7 +49,7 @@ Namespace GrooveObjects
             ' Reports the body as the result text with this node as the owner; space name and
             ' identity are left empty.
             RaiseEvent FoundEntry(New SingleSearchResult(Nothing, objMessage.Content.Body, "Message", Nothing, Nothing, objMessage.Header.URI, Nothing), Me)
-            Return enumWorkState.success
+            Return enumWorkState.Success
         End Function
 
         Public ReadOnly Property GetNodeData() As Object Implements GrooveSearch.IGrooveObject.GetNodeData

@@ -34,7 +34,7 @@ Namespace GrooveObjects
             dtMessageAttachment.Rows.Add(NewRow)
             ' The caption tracks the row count, so two matches show "Attachments (2)".
             Me.Text = "Attachments (" & dtMessageAttachment.Rows.Count & ")"
-            Return enumWorkState.success
+            Return enumWorkState.Success
         End Function
 
         Public ReadOnly Property GetNodeData() As Object Implements GrooveSearch.IGrooveObject.GetNodeData

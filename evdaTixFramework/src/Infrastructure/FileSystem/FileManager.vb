@@ -54,7 +54,7 @@ Public Class FileManager
                 Return CustomTypes.Enumerations.enumWorkState.Complete
             Catch ex As Exception
                 Dim strMessage As String = ex.Message
-                Dialogwindow.ShowUserErrorMessage(strMessage)
+                DialogWindow.ShowUserErrorMessage(strMessage)
                 Return CustomTypes.Enumerations.enumWorkState.InComplete
             End Try
         End Function
@@ -69,7 +69,7 @@ Public Class FileManager
                     Return CustomTypes.Enumerations.enumWorkState.Complete
                 Catch ex As Exception
                     Dim strMessage As String = ex.Message
-                    Dialogwindow.ShowUserErrorMessage(strMessage)
+                    DialogWindow.ShowUserErrorMessage(strMessage)
                     Return CustomTypes.Enumerations.enumWorkState.Exception
                 End Try
             Else
