@@ -16,9 +16,6 @@ namespace GrooveWebServicesV12Helpers {
 	/// blocking calls.
 	/// </summary>
 	public class ContactDirectory : IGrooveWebServicesEventCallback {
-		/// <summary>
-		/// Not referenced in this file.
-		/// </summary>
 		const int DEFAULT_TIME_TO_LIVE_IN_HOURS = 1;
 		const int DEFAULT_TIME_TO_WAIT_IN_SECONDS = 60;
 
@@ -72,7 +69,7 @@ namespace GrooveWebServicesV12Helpers {
 				m_Account.Context);
 			DateTime startTime = DateTime.Now;
 			String eventURL = contactsWebService.Search(EventManager.s_EventURI,
-				1, i_Query, ID);
+				DEFAULT_TIME_TO_LIVE_IN_HOURS, i_Query, ID);
 			if (Context.TraceEnabled) {
 				TimeSpan searchDuration = DateTime.Now.Subtract(startTime);
 				Debug.WriteLine("ContactsWebService::Search, " + searchDuration.TotalMilliseconds + " ms");
@@ -80,7 +77,7 @@ namespace GrooveWebServicesV12Helpers {
 			// The listener is registered only after the request returns its eventURL. An event
 			// posted before this registration is not seen here.
 			EventManager.AddEventListener(m_Account.Context, m_Account.IdentityURL, "urn:groove-net:ContactDirectoryEvent", "", EventManager.s_EventURI,
-				eventURL, 1, this);
+				eventURL, DEFAULT_TIME_TO_LIVE_IN_HOURS, this);
 
 			try {
 				// The deadline reuses startTime. A zero or negative wait skips the loop, so the
@@ -124,13 +121,13 @@ namespace GrooveWebServicesV12Helpers {
 				m_Account.Context);
 			DateTime startTime = DateTime.Now;
 			String eventURL = contactsWebService.Fetch(EventManager.s_EventURI,
-				1, i_ContactURIs, ID);
+				DEFAULT_TIME_TO_LIVE_IN_HOURS, i_ContactURIs, ID);
 			if (Context.TraceEnabled) {
 				TimeSpan searchDuration = DateTime.Now.Subtract(startTime);
 				Debug.WriteLine("ContactsWebService::Fetch, " + searchDuration.TotalMilliseconds + " ms");
 			}
 			EventManager.AddEventListener(m_Account.Context, m_Account.IdentityURL, "urn:groove-net:ContactDirectoryEvent", "", EventManager.s_EventURI,
-				eventURL, 1, this);
+				eventURL, DEFAULT_TIME_TO_LIVE_IN_HOURS, this);
 
 			try {
 				startTime = DateTime.Now.AddSeconds(i_TimeToWaitInSeconds);

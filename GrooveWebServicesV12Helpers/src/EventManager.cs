@@ -15,7 +15,7 @@ namespace GrooveWebServicesV12Helpers
 	/// </summary>
 	public class EventManager
 	{
-		const int DEFAULT_TIME_TO_LIVE_IN_HOURS = 8;
+		internal const int DEFAULT_TIME_TO_LIVE_IN_HOURS = 8;
 		const int POLL_INTERVAL_IN_MILLISECONDS = 500;
 
 		/// <summary>This process's callback URI at the events service.</summary>

@@ -29,11 +29,11 @@ namespace GrooveWebServicesV12Helpers
 			set{ ws = value; }
 		}
 
-		public void Create(Guid x)
+		public void Create(Guid memberId)
 		{
 			try
 			{
-				ws.CreateAsync(x.ToString(),"","");
+				ws.CreateAsync(memberId.ToString(),"","");
 			}
 			catch (Exception ex)
 			{
@@ -41,11 +41,11 @@ namespace GrooveWebServicesV12Helpers
 			}
 		}
 
-		public void Delete(Guid x)
+		public void Delete(Guid memberId)
 		{
 			try
 			{
-				ws.DeleteAsync(x.ToString());
+				ws.DeleteAsync(memberId.ToString());
 			}
 			catch (Exception ex)
 			{
@@ -53,13 +53,13 @@ namespace GrooveWebServicesV12Helpers
 			}
 		}
 
-		public void EnterSpace(Guid x, Guid s)
+		public void EnterSpace(Guid memberId, Guid spaceId)
 		{
 			try
 			{
 				// The member Guid comes first and the space Guid second, in the same order the
 				// proxy method takes them.
-				ws.EnterSpaceAsync(x.ToString(),s.ToString());
+				ws.EnterSpaceAsync(memberId.ToString(),spaceId.ToString());
 			}
 			catch (Exception ex)
 			{
@@ -67,11 +67,11 @@ namespace GrooveWebServicesV12Helpers
 			}
 		}
 
-		public void EnterTool(Guid x, Guid t)
+		public void EnterTool(Guid memberId, Guid toolId)
 		{
 			try
 			{
-				ws.EnterToolAsync(x.ToString(), t.ToString());
+				ws.EnterToolAsync(memberId.ToString(), toolId.ToString());
 			}
 			catch (Exception ex)
 			{
@@ -79,11 +79,11 @@ namespace GrooveWebServicesV12Helpers
 			}
 		}
 
-		public void ExitSpace(Guid x, Guid s)
+		public void ExitSpace(Guid memberId, Guid spaceId)
 		{
 			try
 			{
-				ws.ExitSpaceAsync(x.ToString(), s.ToString());
+				ws.ExitSpaceAsync(memberId.ToString(), spaceId.ToString());
 			}
 			catch (Exception ex)
 			{
@@ -91,11 +91,11 @@ namespace GrooveWebServicesV12Helpers
 			}
 		}
 
-		public void ExitTool(Guid x, Guid t)
+		public void ExitTool(Guid memberId, Guid toolId)
 		{
 			try
 			{
-				ws.ExitToolAsync(x.ToString(), t.ToString());
+				ws.ExitToolAsync(memberId.ToString(), toolId.ToString());
 			}
 			catch (Exception ex)
 			{

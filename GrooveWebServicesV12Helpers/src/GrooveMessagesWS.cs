@@ -25,13 +25,13 @@ namespace GrooveWebServicesV12Helpers
 			set{ ws = value; }
 		}
 
-		public void UpdateUnreadMark(Guid msgGuid, bool xx)
+		public void UpdateUnreadMark(Guid msgGuid, bool unread)
 		{
 			try
 			{
 				// The flag is passed through unchanged, so its meaning comes from the service and
 				// not from this class.
-				ws.UpdateUnreadMarkAsync(msgGuid.ToString(), xx);
+				ws.UpdateUnreadMarkAsync(msgGuid.ToString(), unread);
 			}
 			catch (Exception ex)
 			{
@@ -39,13 +39,13 @@ namespace GrooveWebServicesV12Helpers
 			}
 		}
 
-		public void Update(Guid msgGuid, string p, bool x, string body, int z, int zz, bool xx)
+		public void Update(Guid msgGuid, string subject, bool x, string body, int z, int zz, bool xx)
 		{
 			try
 			{
 				// The arguments go through positionally, so their order must match the generated
 				// UpdateAsync signature exactly.
-				ws.UpdateAsync(msgGuid.ToString(), p, x, body, z, zz, xx);
+				ws.UpdateAsync(msgGuid.ToString(), subject, x, body, z, zz, xx);
 			}
 			catch (Exception ex)
 			{

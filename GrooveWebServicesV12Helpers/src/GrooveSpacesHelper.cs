@@ -26,13 +26,13 @@ namespace GrooveWebServicesV12Helpers
 			set{ ws = value; }
 		}
 
-		public void ExportAsArchive(Guid spaceId, string p)
+		public void ExportAsArchive(Guid spaceId, string archivePath)
 		{
 			try
 			{
-				// The archive is written by the client service to path p, which is not checked
+				// The archive is written by the client service to archivePath, which is not checked
 				// here.
-				ws.ExportAsArchiveAsync(spaceId.ToString(), p);
+				ws.ExportAsArchiveAsync(spaceId.ToString(), archivePath);
 			}
 			catch (Exception ex)
 			{
@@ -40,11 +40,11 @@ namespace GrooveWebServicesV12Helpers
 			}
 		}
 
-		public void UpdateUnreadMark(Guid sp)
+		public void UpdateUnreadMark(Guid spaceId)
 		{
 			try
 			{
-				ws.UpdateUnreadMarkAsync(sp.ToString());
+				ws.UpdateUnreadMarkAsync(spaceId.ToString());
 
 			}
 			catch (Exception ex)
@@ -53,23 +53,23 @@ namespace GrooveWebServicesV12Helpers
 			}
 		}
 
-		public void Update(Guid x, string newName, Guid groupG)
+		public void Update(Guid spaceId, string newName, Guid groupG)
 		{
 			try
 			{
-				ws.UpdateAsync(x.ToString(),newName);
+				ws.UpdateAsync(spaceId.ToString(),newName);
 			}
 			catch (Exception ex)
 			{
 				throw ex;
 			}
 		}
-		public void Create(Guid x, Guid y, string newName, Guid groupG)
+		public void Create(Guid identityId, Guid spaceId, string newName, Guid groupG)
 		{
 			try
 			{
 				// The last argument is always sent as an empty string.
-				ws.CreateAsync(x.ToString(), y.ToString(), newName,"");
+				ws.CreateAsync(identityId.ToString(), spaceId.ToString(), newName,"");
 			}
 			catch (Exception ex)
 			{

@@ -25,13 +25,13 @@ namespace GrooveWebServicesV12Helpers
 			set{ ws = value; }
 		}
 
-		public void Update(Guid x, string sp, int f, int j, int k, bool g)
+		public void Update(Guid subscriptionId, string sourceURI, int timeToLive, int j, int k, bool g)
 		{
 			try
 			{
 				// The three integers and the flag are forwarded as they are, with no range checks
 				// done here.
-				ws.UpdateAsync(x.ToString(), sp, f, j, k, g);
+				ws.UpdateAsync(subscriptionId.ToString(), sourceURI, timeToLive, j, k, g);
 			}
 			catch (Exception ex)
 			{
@@ -39,11 +39,11 @@ namespace GrooveWebServicesV12Helpers
 			}
 		}
 
-		public void Delete(Guid x)
+		public void Delete(Guid subscriptionId)
 		{
 			try
 			{
-				ws.DeleteAsync(x.ToString());
+				ws.DeleteAsync(subscriptionId.ToString());
 			}
 			catch (Exception ex)
 			{
@@ -51,13 +51,13 @@ namespace GrooveWebServicesV12Helpers
 			}
 		}
 
-		public void CreateAggregated2(Guid x, string sp, string p, int y) 
+		public void CreateAggregated2(Guid identityId, string sourceURI, string callbackURI, int timeToLive) 
 		{
 			try
 			{
 				// CreateAggregated2 takes plain strings and an int, unlike CreateAggregated, which
 				// converts two Guids.
-				ws.CreateAggregated2Async(x.ToString(), sp, p, y );
+				ws.CreateAggregated2Async(identityId.ToString(), sourceURI, callbackURI, timeToLive );
 			}
 			catch (Exception ex)
 			{
@@ -65,11 +65,11 @@ namespace GrooveWebServicesV12Helpers
 			}
 		}
 		
-		public void CreateAggregated(Guid x, Guid sp)
+		public void CreateAggregated(Guid identityId, Guid spaceId)
 		{
 			try
 			{
-				ws.CreateAggregatedAsync(x.ToString(), sp.ToString());
+				ws.CreateAggregatedAsync(identityId.ToString(), spaceId.ToString());
 			}
 			catch (Exception ex)
 			{

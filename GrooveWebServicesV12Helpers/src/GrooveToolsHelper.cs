@@ -25,11 +25,11 @@ namespace GrooveWebServicesV12Helpers
 			set{ ws = value; }
 		}
 
-		public void Delete(Guid x)
+		public void Delete(Guid toolId)
 		{
 			try
 			{
-				ws.DeleteAsync(x.ToString());
+				ws.DeleteAsync(toolId.ToString());
 			}
 			catch (Exception ex)
 			{
@@ -51,11 +51,11 @@ namespace GrooveWebServicesV12Helpers
 			}
 		}
 
-		public void ReadTool(Guid x)
+		public void ReadTool(Guid toolId)
 		{
 			try
 			{
-				ws.ReadToolAsync(x.ToString());
+				ws.ReadToolAsync(toolId.ToString());
 			}
 			catch (Exception ex)
 			{
@@ -63,11 +63,11 @@ namespace GrooveWebServicesV12Helpers
 			}
 		}
 
-		public void UpdateUnreadMark(Guid x)
+		public void UpdateUnreadMark(Guid toolId)
 		{
 			try
 			{
-				ws.UpdateUnreadMarkAsync(x.ToString());
+				ws.UpdateUnreadMarkAsync(toolId.ToString());
 			}
 			catch (Exception ex)
 			{
@@ -75,12 +75,12 @@ namespace GrooveWebServicesV12Helpers
 			}
 		}
 
-		public void Update(Guid x, string newName, bool groupG)
+		public void Update(Guid toolId, string newName, bool groupG)
 		{
 			try
 			{
 				// The boolean is forwarded as the third proxy argument, whatever name it has here.
-				ws.UpdateAsync(x.ToString(), newName, groupG); 
+				ws.UpdateAsync(toolId.ToString(), newName, groupG); 
 			}
 			catch (Exception ex)
 			{

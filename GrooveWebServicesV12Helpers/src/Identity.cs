@@ -608,7 +608,7 @@ namespace GrooveWebServicesV12Helpers
 			// Defaults: Tool2Event class, the event manager's own callback URI, no query and a
 			// time-to-live of 8.
 			return this.int_AddAggregatedToolEventListener("urn:groove-net:Tool2Event", EventManager.s_EventURI, 
-				null, "", 8, i_IGrooveWebServicesEventCallback);
+				null, "", EventManager.DEFAULT_TIME_TO_LIVE_IN_HOURS, i_IGrooveWebServicesEventCallback);
 		}
 		public string AddAggregatedToolEventListener(int i_TimeToLive, IGrooveWebServicesEventCallback i_IGrooveWebServicesEventCallback)
 		{
@@ -624,7 +624,7 @@ namespace GrooveWebServicesV12Helpers
 			string callbackURI = (!string.IsNullOrEmpty(i_CallbackURI) ? i_CallbackURI : EventManager.s_EventURI);
 			string query = (!string.IsNullOrEmpty(i_Query) ? i_Query : "");
 			return this.int_AddAggregatedToolEventListener(eventClass, callbackURI, 
-				null, query, 8, i_IGrooveWebServicesEventCallback);
+				null, query, EventManager.DEFAULT_TIME_TO_LIVE_IN_HOURS, i_IGrooveWebServicesEventCallback);
 		}
 
 		public string AddAggregatedToolEventListener(string i_EventClass, string i_CallbackURI, string i_Query, int i_TimeToLive, IGrooveWebServicesEventCallback i_IGrooveWebServicesEventCallback)
@@ -647,7 +647,7 @@ namespace GrooveWebServicesV12Helpers
 			string callbackURI = (!string.IsNullOrEmpty(i_CallbackURI) ? i_CallbackURI : EventManager.s_EventURI);
 			string query = (!string.IsNullOrEmpty(i_Query) ? i_Query : "");
 			this.int_AddAggregatedToolEventListener(eventClass, callbackURI, 
-				i_SubscriptionID, query, 8, i_IGrooveWebServicesEventCallback);
+				i_SubscriptionID, query, EventManager.DEFAULT_TIME_TO_LIVE_IN_HOURS, i_IGrooveWebServicesEventCallback);
 		}
 
 		public void AddAggregatedToolEventListener(string i_EventClass, string i_CallbackURI, string i_Query, string i_SubscriptionID, int i_TimeToLive, IGrooveWebServicesEventCallback i_IGrooveWebServicesEventCallback)
