@@ -5,7 +5,7 @@ Imports GrooveSearch.GrooveObjects
 Imports NPOI.HSSF.UserModel
 
 ''' <summary>
-''' Jobs 5-7: the results grids that a search and the results tree open in frmGrooveSearch, and what
+''' The results grids that a search and the results tree open in frmGrooveSearch, and what
 ''' the user does from them (View in Groove, Open file, Print, Export to Excel), against the stand-in host.
 ''' </summary>
 <Collection("Host")>

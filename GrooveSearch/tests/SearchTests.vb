@@ -1,7 +1,7 @@
 Imports System.Xml.Linq
 Imports GrooveSearch
 
-''' <summary>Job 4: searches typed into frmGrooveSearch for the sample's first account (Alice Archer).</summary>
+''' <summary>Searches typed into frmGrooveSearch for the sample's first account (Alice Archer).</summary>
 <Collection("Host")>
 Public Class SearchTests
     Private ReadOnly fx As HostFixture

@@ -1,6 +1,6 @@
 Imports GrooveSearch
 
-''' <summary>Jobs 2, 3, 8, 9, 10: the account on the splash and in the menu, Delete, toolbar toggles, About box.</summary>
+''' <summary>The account on the splash and in the menu, Delete, toolbar toggles, About box.</summary>
 <Collection("Host")>
 Public Class WindowTests
     Private ReadOnly fx As HostFixture

@@ -13,7 +13,7 @@ using Xunit;
 
 namespace GrooveWebServicesV12Helpers.Tests
 {
-	/// <summary>Job 21: each wrapper's calls reach the stand-in host and raise their Completed events.</summary>
+	/// <summary>Each wrapper's calls reach the stand-in host and raise their Completed events.</summary>
 	[Collection("Host")]
 	public class AsyncWrapperTests
 	{

@@ -9,7 +9,7 @@ using Xunit;
 
 namespace GrooveWebServicesV12Helpers.Tests
 {
-	/// <summary>Jobs 13, 14, 15, 17 and 20: accounts, workspaces, messages, Local, binding.</summary>
+	/// <summary>Accounts, workspaces, messages, Local, binding.</summary>
 	[Collection("Host")]
 	public class CoreTests
 	{
@@ -60,25 +60,25 @@ namespace GrooveWebServicesV12Helpers.Tests
 		public void WorkspaceManagement()
 		{
 			Identity identity = m_Fixture.Bob.Identities[0];
-			string plain = identity.CreateSpace("Job14 plain");
-			string described = identity.CreateSpace("Job14 described", "With a description");
-			string typed = identity.CreateSpace("Job14 typed", "Typed", "urn:groove.net:Groove.Core.Tools.System.TelespaceTypes.Generic");
+			string plain = identity.CreateSpace("Space test plain");
+			string described = identity.CreateSpace("Space test described", "With a description");
+			string typed = identity.CreateSpace("Space test typed", "Typed", "urn:groove.net:Groove.Core.Tools.System.TelespaceTypes.Generic");
 			Assert.StartsWith("/GWS/Groove/2.0/Spaces/grooveTelespace/", plain);
 			Assert.Equal("With a description", DescriptionOf(described));
 
 			string gsaPath = Path.GetTempFileName();
 			File.WriteAllBytes(gsaPath, new byte[] { 1, 2, 3 });
-			string fromPath = identity.CreateSpaceFromGSA(gsaPath, "Job14 archive path", "secret");
-			string fromBytes = identity.CreateSpaceFromGSA(new byte[] { 1, 2, 3, 4 }, "Job14 archive bytes", "secret");
+			string fromPath = identity.CreateSpaceFromGSA(gsaPath, "Space test archive path", "secret");
+			string fromBytes = identity.CreateSpaceFromGSA(new byte[] { 1, 2, 3, 4 }, "Space test archive bytes", "secret");
 			Assert.Equal("Created from an archive of 4 bytes", DescriptionOf(fromBytes));
-			Assert.Throws<SoapException>(() => identity.CreateSpaceFromGSA(gsaPath + ".missing", "Job14 none", "x"));
+			Assert.Throws<SoapException>(() => identity.CreateSpaceFromGSA(gsaPath + ".missing", "Space test none", "x"));
 
-			string sharing = identity.CreateGrooveFileSharingSpace(Path.GetTempPath(), "Job14 sharing");
+			string sharing = identity.CreateGrooveFileSharingSpace(Path.GetTempPath(), "Space test sharing");
 			string[] standard = Names(identity.StandardSpaces);
-			Assert.Contains("Job14 plain", standard);
-			Assert.Contains("Job14 typed", standard);
-			Assert.Contains("Job14 archive path", standard);
-			Assert.DoesNotContain("Job14 sharing", standard);
+			Assert.Contains("Space test plain", standard);
+			Assert.Contains("Space test typed", standard);
+			Assert.Contains("Space test archive path", standard);
+			Assert.DoesNotContain("Space test sharing", standard);
 			Assert.Contains(sharing, identity.GetSpaces(FileSharing).Select(s => s.URI));
 
 			string invitation = identity.SerializeInvitationForSpace(plain, "Participant");
@@ -86,13 +86,13 @@ namespace GrooveWebServicesV12Helpers.Tests
 			Assert.Contains(plain, invitation);
 			string invitationPath = gsaPath + ".gwi";
 			identity.CreateInvitationFileForSpace(invitationPath, described, "Manager");
-			Assert.Contains("Job14 described", File.ReadAllText(invitationPath));
+			Assert.Contains("Space test described", File.ReadAllText(invitationPath));
 			File.Delete(invitationPath);
 			File.Delete(gsaPath);
 
 			foreach (string uri in new[] { plain, described, typed, fromPath, fromBytes, sharing })
 				identity.DeleteSpace(uri, true, true);
-			Assert.DoesNotContain(Names(identity.StandardSpaces), n => n.StartsWith("Job14"));
+			Assert.DoesNotContain(Names(identity.StandardSpaces), n => n.StartsWith("Space test"));
 			Assert.Throws<SoapException>(() => identity.OpenSpace(plain));
 		}
 
@@ -101,43 +101,43 @@ namespace GrooveWebServicesV12Helpers.Tests
 		{
 			Identity alice = m_Fixture.Alice.Identities[0];
 			Identity bob = m_Fixture.Bob.Identities[0];
-			alice.SendMessage(bob.URI, "Job15 plain");
+			alice.SendMessage(bob.URI, "Message test plain");
 			string file = Path.GetTempFileName();
 			File.WriteAllText(file, "twelve bytes");
-			alice.SendMessage(bob.URI, "Job15 with file", file);
+			alice.SendMessage(bob.URI, "Message test with file", file);
 
 			Message[] bobMessages = m_Fixture.Bob.Messages;
-			Message plain = bobMessages.Single(m => m.Content.Body == "Job15 plain");
+			Message plain = bobMessages.Single(m => m.Content.Body == "Message test plain");
 			Assert.Equal("Alice Archer", plain.Header.Sender);
 			Assert.Equal("New", plain.Header.Category);
 			Assert.Equal(new[] { "Bob Baker" }, plain.Header.Recipients.Select(r => r.Name));
 			Assert.False(plain.Header.HasAttachments);
-			Message withFile = bobMessages.Single(m => m.Content.Body == "Job15 with file");
+			Message withFile = bobMessages.Single(m => m.Content.Body == "Message test with file");
 			Assert.True(withFile.Header.HasAttachments);
 			MessageAttachment attachment = withFile.Content.Attachments.Single();
 			Assert.Equal(Path.GetFileName(file), attachment.DisplayName);
 			Assert.Equal(12, attachment.Size);
 			Assert.Equal(MessageAttachment.AttachmentType.File, attachment.Type);
-			Assert.Contains(m_Fixture.Alice.Messages, m => m.Content.Body == "Job15 plain" && m.Header.Category == "Sent");
+			Assert.Contains(m_Fixture.Alice.Messages, m => m.Content.Body == "Message test plain" && m.Header.Category == "Sent");
 
-			bob.ReplyToMessage(plain.Header.URI, "Job15 reply");
-			Message reply = m_Fixture.Alice.Messages.Single(m => m.Content.Body.StartsWith("Job15 reply"));
+			bob.ReplyToMessage(plain.Header.URI, "Message test reply");
+			Message reply = m_Fixture.Alice.Messages.Single(m => m.Content.Body.StartsWith("Message test reply"));
 			Assert.Equal("Bob Baker", reply.Header.Sender);
-			Assert.Contains("Job15 plain", reply.Content.Body);
+			Assert.Contains("Message test plain", reply.Content.Body);
 
 			Identity aliceWork = m_Fixture.Alice.Identities[1];
-			bob.ForwardMessage(withFile.Header.URI, "Job15 forward", aliceWork.URI);
-			Message forward = m_Fixture.Alice.Messages.Single(m => m.Content.Body.StartsWith("Job15 forward"));
+			bob.ForwardMessage(withFile.Header.URI, "Message test forward", aliceWork.URI);
+			Message forward = m_Fixture.Alice.Messages.Single(m => m.Content.Body.StartsWith("Message test forward"));
 			Assert.Equal("Alice Archer (Work)", forward.Header.Recipients.Single().Name);
 			Assert.Equal(Path.GetFileName(file), forward.Content.Attachments.Single().DisplayName);
 
 			// An identity built from its raw record and a context finds its account to send from.
 			Context context = new Context();
 			GrooveAccountsWebService.Identity2 raw = Account.CreateInitializedAccountsWebService(null, "/GWS/Groove/2.0/Accounts/", context).Read()[0].Identities[0];
-			new Identity(raw, context).SendMessage(bob.URI, "Job15 from raw");
-			Assert.Contains(m_Fixture.Bob.Messages, m => m.Content.Body == "Job15 from raw" && m.Header.Sender == "Alice Archer");
+			new Identity(raw, context).SendMessage(bob.URI, "Message test from raw");
+			Assert.Contains(m_Fixture.Bob.Messages, m => m.Content.Body == "Message test from raw" && m.Header.Sender == "Alice Archer");
 
-			Assert.Throws<SoapException>(() => alice.SendMessage(bob.URI, "Job15 missing", file + ".missing"));
+			Assert.Throws<SoapException>(() => alice.SendMessage(bob.URI, "Message test missing", file + ".missing"));
 			File.Delete(file);
 		}
 

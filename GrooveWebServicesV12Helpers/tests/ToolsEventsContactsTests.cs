@@ -10,7 +10,7 @@ using Xunit;
 
 namespace GrooveWebServicesV12Helpers.Tests
 {
-	/// <summary>Jobs 16, 18 and 19: tool data, events through the EventManager, contact directories.</summary>
+	/// <summary>Tool data, events through the EventManager, contact directories.</summary>
 	[Collection("Host")]
 	public class ToolsEventsContactsTests
 	{
@@ -111,12 +111,12 @@ namespace GrooveWebServicesV12Helpers.Tests
 			identity.OnSpaceAddedEvent += added;
 			identity.OnSpaceRenamedEvent += renamed;
 			identity.OnSpaceRemovedEvent += removed;
-			string uri = identity.CreateSpace("Job18 events");
-			WaitFor(() => saw("added Job18 events"));
+			string uri = identity.CreateSpace("Event test events");
+			WaitFor(() => saw("added Event test events"));
 			Guid id = new Guid(uri.Substring(uri.LastIndexOf('/') + 1));
 			using (GrooveSpacesHelper spaces = new GrooveSpacesHelper())
-				spaces.Update(id, "Job18 renamed", Guid.Empty);
-			WaitFor(() => saw("renamed Job18 renamed"));
+				spaces.Update(id, "Event test renamed", Guid.Empty);
+			WaitFor(() => saw("renamed Event test renamed"));
 			identity.DeleteSpace(uri, true, true);
 			WaitFor(() => saw("removed " + uri));
 			identity.OnSpaceAddedEvent -= added;
