@@ -1,6 +1,7 @@
 #!/usr/bin/env bash
 # Builds each test project, runs its tests under Mono and Xvfb one after another, and prints "N passed, N failed, N skipped".
 # One test project per line; its DLL is bin/Debug/net48/<project file name>.dll.
+# -noappdomain: unloading a test AppDomain under Mono can abort its timer thread mid-sort, and the runner then stops or hangs.
 TEST_PROJECTS=(
   evdaTixFramework/tests/evdaTixFramework.Tests.vbproj
   GrooveWebServicesV12Helpers/tests/GrooveWebServicesV12Helpers.Tests.csproj
@@ -15,7 +16,7 @@ for proj in "${TEST_PROJECTS[@]}"; do
   name=$(basename "$proj"); name=${name%.*}
   if ! dotnet build "$proj" -nologo -v q; then echo "BUILD FAILED: $proj"; status=1; continue; fi
   dll="$(dirname "$proj")/bin/Debug/net48/$name.dll"
-  out=$(timeout 1200 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "$dll" -parallel none 2>&1) || status=1
+  out=$(timeout 1200 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "$dll" -parallel none -noappdomain 2>&1) || status=1
   echo "$out"
   line=$(grep -oE 'Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+, Skipped: [0-9]+' <<<"$out" | tail -1)
   if [ -z "$line" ]; then echo "NO SUMMARY: $dll"; status=1; continue; fi

@@ -17,7 +17,7 @@ Public Class HostFixture
     Private ReadOnly uiErrors As New List(Of Exception)
 
     Public Sub New()
-        Host = Global.GrooveHost.Host.Start(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "sample-data.xml"), 0)
+        Host = Global.GrooveHost.Host.Start(Path.Combine(Path.GetDirectoryName(GetType(HostFixture).Assembly.Location), "sample-data.xml"), 0)
         Dim ready As New ManualResetEventSlim()
         Dim startError As Exception = Nothing
         Dim ui As New Thread(Sub()

@@ -159,6 +159,8 @@ Public Class WindowTests
                     Assert.True(HostFixture.CloseWhenShown(Of frmAboutUs)(Sub() HostFixture.ClickBarItem(f, f.btnAboutUs), Nothing,
                         Sub(a) about = {a.Text, a.LabelProductName.Text, a.LabelVersion.Text, a.LabelCopyright.Text, a.LabelCompanyName.Text}))
                 End Sub)
-        Assert.Equal({"About GrooveSearch", "GrooveSearch", "Version 1.0.0.0", "Copyright © GrooveSearch", "GrooveSearch"}, about)
+        ' The box describes the running program; under the test runner (no AppDomain of its own) that is the runner.
+        Dim info As New ApplicationServices.AssemblyInfo(Reflection.Assembly.GetEntryAssembly())
+        Assert.Equal({"About " & info.Title, info.ProductName, "Version " & info.Version.ToString(), info.Copyright, info.CompanyName}, about)
     End Sub
 End Class

@@ -16,7 +16,7 @@ namespace GrooveWebServicesV12Helpers.Tests
 
 		public HostFixture()
 		{
-			string data = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "sample-data.xml");
+			string data = Path.Combine(Path.GetDirectoryName(typeof(HostFixture).Assembly.Location), "sample-data.xml");
 			Host = GrooveHost.Host.Start(data, 0);
 		}
 
